@@ -1,0 +1,220 @@
+namespace Solvonex.Design
+{
+    partial class EditDoubleEditorPlugIn : Solvonex.Design.Plugin.PlugInStandard
+    {
+        #region Base Class Overrides
+        protected override void Dispose(bool disposing)
+        {
+          if (disposing && (components != null))
+          {
+            components.Dispose();
+          }
+          base.Dispose(disposing);
+        }
+        #endregion
+            
+        #region Initialize Component
+        private void InitializeComponent()
+        {
+          this.AutoSizeCheckBox = new Solvonex.Design.Plugin.EditorControls.CheckBox();
+          this.ReadOnlyCheckBox = new Solvonex.Design.Plugin.EditorControls.CheckBox();
+          this.MaxLengthNumericUpDown = new Solvonex.Design.Plugin.EditorControls.NumericUpDown();
+          this.label7 = new Solvonex.Design.Plugin.EditorControls.FocusLabel();
+          this.FontButton = new Solvonex.Design.Plugin.EditorControls.FontButton();
+          this.label2 = new Solvonex.Design.Plugin.EditorControls.FocusLabel();
+          this.BorderStyleComboBox = new Solvonex.Design.Plugin.EditorControls.ComboBox();
+          this.label5 = new Solvonex.Design.Plugin.EditorControls.FocusLabel();
+          this.TextAlignComboBox = new Solvonex.Design.Plugin.EditorControls.ComboBox();
+          this.label1 = new Solvonex.Design.Plugin.EditorControls.FocusLabel();
+          this.BackColorPicker = new Solvonex.Design.Plugin.EditorControls.ColorPicker();
+          this.label4 = new Solvonex.Design.Plugin.EditorControls.FocusLabel();
+          this.ForeColorPicker = new Solvonex.Design.Plugin.EditorControls.ColorPicker();
+          this.UpdateOnLostFocusCheckBox = new Solvonex.Design.Plugin.EditorControls.CheckBox();
+          this.NameTextBox = new Solvonex.Design.Plugin.EditorControls.EditBox();
+          this.focusLabel1 = new Solvonex.Design.Plugin.EditorControls.FocusLabel();
+          ((System.ComponentModel.ISupportInitialize)(this.MaxLengthNumericUpDown)).BeginInit();
+          this.SuspendLayout();
+          // 
+          // AutoSizeCheckBox
+          // 
+          this.AutoSizeCheckBox.Location = new System.Drawing.Point(232, 48);
+          this.AutoSizeCheckBox.Name = "AutoSizeCheckBox";
+          this.AutoSizeCheckBox.PropertyName = "AutoSize";
+          this.AutoSizeCheckBox.TabIndex = 0;
+          this.AutoSizeCheckBox.Text = "Auto Size";
+          // 
+          // ReadOnlyCheckBox
+          // 
+          this.ReadOnlyCheckBox.Location = new System.Drawing.Point(232, 72);
+          this.ReadOnlyCheckBox.Name = "ReadOnlyCheckBox";
+          this.ReadOnlyCheckBox.PropertyName = "ReadOnly";
+          this.ReadOnlyCheckBox.TabIndex = 1;
+          this.ReadOnlyCheckBox.Text = "Read Only";
+          // 
+          // MaxLengthNumericUpDown
+          // 
+          this.MaxLengthNumericUpDown.Location = new System.Drawing.Point(288, 8);
+          this.MaxLengthNumericUpDown.Maximum = new decimal(new int[] {
+            32767,
+            0,
+            0,
+            0});
+          this.MaxLengthNumericUpDown.Name = "MaxLengthNumericUpDown";
+          this.MaxLengthNumericUpDown.PropertyName = "MaxLength";
+          this.MaxLengthNumericUpDown.Size = new System.Drawing.Size(72, 20);
+          this.MaxLengthNumericUpDown.TabIndex = 6;
+          this.MaxLengthNumericUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right;
+          // 
+          // label7
+          // 
+          this.label7.FocusControl = this.MaxLengthNumericUpDown;
+          this.label7.Location = new System.Drawing.Point(227, 7);
+          this.label7.Name = "label7";
+          this.label7.Size = new System.Drawing.Size(61, 18);
+          this.label7.Text = "Max Length";
+          // 
+          // FontButton
+          // 
+          this.FontButton.Location = new System.Drawing.Point(232, 144);
+          this.FontButton.Name = "FontButton";
+          this.FontButton.PropertyName = "Font";
+          this.FontButton.TabIndex = 8;
+          // 
+          // label2
+          // 
+          this.label2.FocusControl = this.BorderStyleComboBox;
+          this.label2.Location = new System.Drawing.Point(8, 88);
+          this.label2.Name = "label2";
+          this.label2.Size = new System.Drawing.Size(64, 18);
+          this.label2.Text = "Border Style";
+          // 
+          // BorderStyleComboBox
+          // 
+          this.BorderStyleComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+          this.BorderStyleComboBox.Location = new System.Drawing.Point(72, 88);
+          this.BorderStyleComboBox.Name = "BorderStyleComboBox";
+          this.BorderStyleComboBox.PropertyName = "BorderStyle";
+          this.BorderStyleComboBox.Size = new System.Drawing.Size(144, 21);
+          this.BorderStyleComboBox.TabIndex = 7;
+          // 
+          // label5
+          // 
+          this.label5.FocusControl = this.TextAlignComboBox;
+          this.label5.Location = new System.Drawing.Point(20, 64);
+          this.label5.Name = "label5";
+          this.label5.Size = new System.Drawing.Size(52, 18);
+          this.label5.Text = "Text Align";
+          // 
+          // TextAlignComboBox
+          // 
+          this.TextAlignComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+          this.TextAlignComboBox.Location = new System.Drawing.Point(72, 64);
+          this.TextAlignComboBox.Name = "TextAlignComboBox";
+          this.TextAlignComboBox.PropertyName = "TextAlign";
+          this.TextAlignComboBox.Size = new System.Drawing.Size(144, 21);
+          this.TextAlignComboBox.TabIndex = 5;
+          // 
+          // label1
+          // 
+          this.label1.FocusControl = this.BackColorPicker;
+          this.label1.Location = new System.Drawing.Point(15, 169);
+          this.label1.Name = "label1";
+          this.label1.Size = new System.Drawing.Size(57, 18);
+          this.label1.Text = "Back Color";
+          // 
+          // BackColorPicker
+          // 
+          this.BackColorPicker.Location = new System.Drawing.Point(72, 168);
+          this.BackColorPicker.Name = "BackColorPicker";
+          this.BackColorPicker.PropertyName = "BackColor";
+          this.BackColorPicker.Size = new System.Drawing.Size(144, 21);
+          this.BackColorPicker.TabIndex = 4;
+          // 
+          // label4
+          // 
+          this.label4.FocusControl = this.ForeColorPicker;
+          this.label4.Location = new System.Drawing.Point(17, 145);
+          this.label4.Name = "label4";
+          this.label4.Size = new System.Drawing.Size(55, 18);
+          this.label4.Text = "Fore Color";
+          // 
+          // ForeColorPicker
+          // 
+          this.ForeColorPicker.Location = new System.Drawing.Point(72, 144);
+          this.ForeColorPicker.Name = "ForeColorPicker";
+          this.ForeColorPicker.PropertyName = "ForeColor";
+          this.ForeColorPicker.Size = new System.Drawing.Size(144, 21);
+          this.ForeColorPicker.TabIndex = 3;
+          // 
+          // UpdateOnLostFocusCheckBox
+          // 
+          this.UpdateOnLostFocusCheckBox.Location = new System.Drawing.Point(232, 96);
+          this.UpdateOnLostFocusCheckBox.Name = "UpdateOnLostFocusCheckBox";
+          this.UpdateOnLostFocusCheckBox.PropertyName = "UpdateOnLostFocus";
+          this.UpdateOnLostFocusCheckBox.Size = new System.Drawing.Size(136, 24);
+          this.UpdateOnLostFocusCheckBox.TabIndex = 2;
+          this.UpdateOnLostFocusCheckBox.Text = "Update On Lost Focus";
+          // 
+          // NameTextBox
+          // 
+          this.NameTextBox.Location = new System.Drawing.Point(72, 8);
+          this.NameTextBox.Name = "NameTextBox";
+          this.NameTextBox.PropertyName = "Value";
+          this.NameTextBox.Size = new System.Drawing.Size(144, 20);
+          this.NameTextBox.TabIndex = 13;
+          // 
+          // focusLabel1
+          // 
+          this.focusLabel1.FocusControl = this.NameTextBox;
+          this.focusLabel1.Location = new System.Drawing.Point(38, 10);
+          this.focusLabel1.Name = "focusLabel1";
+          this.focusLabel1.Size = new System.Drawing.Size(34, 14);
+          this.focusLabel1.Text = "Value";
+          // 
+          // EditDoubleEditorPlugIn
+          // 
+          this.Controls.Add(this.NameTextBox);
+          this.Controls.Add(this.focusLabel1);
+          this.Controls.Add(this.UpdateOnLostFocusCheckBox);
+          this.Controls.Add(this.BackColorPicker);
+          this.Controls.Add(this.label4);
+          this.Controls.Add(this.ForeColorPicker);
+          this.Controls.Add(this.TextAlignComboBox);
+          this.Controls.Add(this.label5);
+          this.Controls.Add(this.label2);
+          this.Controls.Add(this.BorderStyleComboBox);
+          this.Controls.Add(this.FontButton);
+          this.Controls.Add(this.label7);
+          this.Controls.Add(this.MaxLengthNumericUpDown);
+          this.Controls.Add(this.ReadOnlyCheckBox);
+          this.Controls.Add(this.AutoSizeCheckBox);
+          this.Controls.Add(this.label1);
+          this.Name = "EditDoubleEditorPlugIn";
+          this.Size = new System.Drawing.Size(488, 232);
+          this.Title = "Edit Double Editor";
+          ((System.ComponentModel.ISupportInitialize)(this.MaxLengthNumericUpDown)).EndInit();
+          this.ResumeLayout(false);
+        }
+        #endregion
+        #region PlugIn Variables
+        private Solvonex.Design.Plugin.EditorControls.CheckBox AutoSizeCheckBox;
+        private Solvonex.Design.Plugin.EditorControls.CheckBox ReadOnlyCheckBox;
+        private Solvonex.Design.Plugin.EditorControls.NumericUpDown MaxLengthNumericUpDown;
+        private Solvonex.Design.Plugin.EditorControls.FocusLabel label7;
+        private Solvonex.Design.Plugin.EditorControls.FontButton FontButton;
+        private Solvonex.Design.Plugin.EditorControls.FocusLabel label2;
+        private Solvonex.Design.Plugin.EditorControls.ComboBox BorderStyleComboBox;
+        private Solvonex.Design.Plugin.EditorControls.FocusLabel label5;
+        private Solvonex.Design.Plugin.EditorControls.ComboBox TextAlignComboBox;
+        private Solvonex.Design.Plugin.EditorControls.FocusLabel label1;
+        private Solvonex.Design.Plugin.EditorControls.ColorPicker BackColorPicker;
+        private Solvonex.Design.Plugin.EditorControls.FocusLabel label4;
+        private Solvonex.Design.Plugin.EditorControls.ColorPicker ForeColorPicker;
+        private Solvonex.Design.Plugin.EditorControls.CheckBox UpdateOnLostFocusCheckBox;
+        private Solvonex.Design.Plugin.EditorControls.EditBox NameTextBox;
+        private Solvonex.Design.Plugin.EditorControls.FocusLabel focusLabel1;
+        #endregion
+
+        private System.ComponentModel.Container components = null;
+    }
+}
