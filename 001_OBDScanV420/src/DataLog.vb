@@ -67,12 +67,10 @@ Public Class DataLog
         namer = "OBDScan 4.20.EXE"
         On Error GoTo Err_Handler
 
-        ' OpenOrCreate does not truncate an existing file. If the new content is shorter, old
-        ' bytes remain after it.
-        io = New IO.FileStream(Name, System.IO.FileMode.OpenOrCreate)
+        io = New IO.FileStream(Name, System.IO.FileMode.Create)
         Dim sw As New IO.StreamWriter(io) 'allows this process to write to an existing file
         sw.WriteLine(Title)
-        While ptr < (array_count / Cols)
+        While ptr < array_count
 
 
             ln_buf = ""

@@ -1,0 +1,23 @@
+using System.ComponentModel;
+using System.ComponentModel.Design;
+
+namespace System.Runtime.CompilerServices
+{
+	[AttributeUsage(AttributeTargets.Method, Inherited = false)]
+	internal sealed class ModuleInitializerAttribute : Attribute { }
+}
+
+namespace Solvonex.Tests
+{
+	/// <summary>
+	/// Tests begin behind the licence check: the design-time licence context is set once, before any control is made.
+	/// </summary>
+	internal static class LicenseContextSetup
+	{
+		[System.Runtime.CompilerServices.ModuleInitializer]
+		internal static void Init()
+		{
+			LicenseManager.CurrentContext = new DesigntimeLicenseContext();
+		}
+	}
+}
