@@ -66,6 +66,7 @@ Module Common
     Public STFT2 As Boolean
     Public LTFT2 As Boolean
     Public Serial As Boolean ' Use serial cable
+    Public PID20En As Boolean 'PIDs 21-40 decoded
 
     ''' <summary>
     ''' Status codes returned by the D2XX calls; only FT_OK means success.

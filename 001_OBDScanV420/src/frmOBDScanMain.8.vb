@@ -682,8 +682,8 @@ Partial Public Class frmOBDScanMain
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        bAFRstop = True
     End Sub
 
     'Datalog
