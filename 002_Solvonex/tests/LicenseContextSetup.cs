@@ -1,5 +1,9 @@
 using System.ComponentModel;
 using System.ComponentModel.Design;
+using Xunit;
+
+// Tests show forms and open editor windows, which they find among the open forms: one at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
 
 namespace System.Runtime.CompilerServices
 {

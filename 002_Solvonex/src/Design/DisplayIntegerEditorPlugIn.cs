@@ -10,7 +10,7 @@ namespace Solvonex.Design
 {
 	[DesignerCategory("Form")]
 	[ToolboxItem(false)]
-	public partial class DisplayIntegerEditorPlugIn : Solvonex.Design.Plugin.PlugInStandard
+	public partial class DisplayIntegerEditorPlugIn : PlugInStandard
 	{
 		public DisplayIntegerEditorPlugIn()
 		{

@@ -1,6 +1,6 @@
 namespace Solvonex.Design
 {
-    partial class EditDoubleEditorPlugIn : Solvonex.Design.Plugin.PlugInStandard
+    partial class EditDoubleEditorPlugIn : PlugInStandard
     {
         #region Base Class Overrides
         protected override void Dispose(bool disposing)

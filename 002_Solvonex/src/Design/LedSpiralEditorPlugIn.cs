@@ -7,7 +7,7 @@ using System.Windows.Forms;
 using System.Windows.Forms.Design;
 using System.Drawing;
 using System.Drawing.Design;
-using Solvonex.Instrumentation.Design;
+using Solvonex.Design;
 using Solvonex.Design.Plugin;
 
 namespace Solvonex.Design
@@ -18,7 +18,7 @@ namespace Solvonex.Design
     /// </summary>
     [ToolboxItem(false)]
     [DesignerCategory("Form")]
-    public class LedSpiralEditorPlugIn : Solvonex.Design.Plugin.PlugInStandard
+    public class LedSpiralEditorPlugIn : PlugInStandard
     {
         private Solvonex.Design.Plugin.EditorControls.CheckBox AutoSizeCheckBox;
         private Solvonex.Design.Plugin.EditorControls.FocusLabel label6;

@@ -6,7 +6,6 @@ using System.Windows.Forms;
 using System.Windows.Forms.Design;
 using System.Drawing;
 using System.Drawing.Design;
-using Solvonex.Instrumentation.Design;
 using Solvonex.Design.Plugin;
 
 namespace Solvonex.Design
@@ -17,7 +16,7 @@ namespace Solvonex.Design
     /// </summary>
     [ToolboxItem(false)]
     [DesignerCategory("Form")]
-    public class ModeComboBoxEditorPlugIn : Solvonex.Design.Plugin.PlugInStandard
+    public class ModeComboBoxEditorPlugIn : PlugInStandard
     {
         #region Designer defined variables
 

@@ -17,7 +17,7 @@ namespace Solvonex.Design
     /// </summary>
     [ToolboxItem(false)]
     [DesignerCategory("code")]
-    public class ModeComboBoxItemCollectionEditorPlugIn : Solvonex.Design.Plugin.PlugInCollection
+    public class ModeComboBoxItemCollectionEditorPlugIn : PlugInCollection
     {
         public ModeComboBoxItemCollectionEditorPlugIn()
         {

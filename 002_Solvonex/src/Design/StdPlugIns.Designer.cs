@@ -4,7 +4,7 @@ namespace Solvonex.Design
 
 
 	[System.ComponentModel.DesignerCategoryAttribute("Form"), System.ComponentModel.ToolboxItem( false )]
-	public class SevenSegmentHexadecimalEditorPlugIn : Solvonex.Design.Plugin.PlugInStandard
+	public class SevenSegmentHexadecimalEditorPlugIn : PlugInStandard
 	{
 		private Solvonex.Design.Plugin.EditorControls.CheckBox AutoSizeCheckBox;
 		private Solvonex.Design.Plugin.EditorControls.ComboBox DigitLeadingStyleComboBox;

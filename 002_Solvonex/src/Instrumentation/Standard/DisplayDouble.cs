@@ -20,7 +20,7 @@ namespace Solvonex.Instrumentation.Standard
 	[LicenseProvider(typeof(SolvonexLicenseProviderStd))]
 	[DefaultProperty("Name")]
 	[DefaultEvent("ValueChanged")]
-	[Designer(typeof(DisplayDoubleDesigner))]
+	[Designer(typeof(DisplayStringDesigner))]
 	[Description("DisplayDouble")]
 	public class DisplayDouble : ControlBase
 	{

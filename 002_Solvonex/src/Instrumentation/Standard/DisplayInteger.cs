@@ -21,7 +21,7 @@ namespace Solvonex.Instrumentation.Standard
 	[DefaultProperty("Name")]
 	[DefaultEvent("ValueChanged")]
 	[Description("Display Integer")]
-	[Designer(typeof(DisplayIntegerDesigner))]
+	[Designer(typeof(DisplayStringDesigner))]
 	public class DisplayInteger : ControlBase
 	{
 		/// <summary>

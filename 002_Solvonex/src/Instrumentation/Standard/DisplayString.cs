@@ -63,6 +63,17 @@ namespace Solvonex.Instrumentation.Standard
             return "Display String";
         }
 
+        protected override void CreateObjects()
+        {
+            m_Value = new ValueString();
+            AddSubClass(m_Value);
+            m_Value.Changed += new ValueStringEventHandler(OnValueChanged);
+            m_Value.Changing += new ValueStringEventHandler(OnValueBeforeChange);
+
+            m_TextLayout = new TextLayoutFull();
+            AddSubClass(m_TextLayout);
+        }
+
         /// <summary>
         /// Base defaults are applied first so that the values below override them.
         /// </summary>

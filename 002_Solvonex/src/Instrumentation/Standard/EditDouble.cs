@@ -60,6 +60,16 @@ namespace Solvonex.Instrumentation.Standard
             return "Edit Double";
         }
 
+        protected override void CreateObjects()
+        {
+            this.m_Value = new ValueDouble();
+            this.AddSubClass(this.Value);
+            this.Value.Changed += new ValueDoubleEventHandler(this.OnValueChanged);
+            this.Value.Changing += new ValueDoubleEventHandler(this.OnValueBeforeChange);
+            this.m_TextFormatting = new TextFormatDoubleAll();
+            this.AddSubClass(this.TextFormatting);
+        }
+
         protected override void SetDefaults()
         {
             base.SetDefaults();

@@ -68,6 +68,18 @@ namespace Solvonex.Instrumentation.Standard
 			return "Gauge Angular";
 		}
 
+		protected override void CreateObjects()
+		{
+			m_ColorSections = new Solvonex.Classes.ColorSectionCollection(this);
+			m_Pointers = new Solvonex.Classes.PointerGaugeAngularCollection(this);
+			m_Pointers.ObjectAdded += m_Pointers_ObjectAdded;
+			m_Pointers.ObjectRemoved += m_Pointers_ObjectRemoved;
+			m_Hub = new Solvonex.Classes.Hub(); AddSubClass(m_Hub);
+			m_ScaleRange = new Solvonex.Classes.ScaleRangeAngular(); AddSubClass(m_ScaleRange); I_Range = m_ScaleRange;
+			m_ScaleDisplay = new Solvonex.Classes.ScaleDisplayAngular(); AddSubClass(m_ScaleDisplay); I_Display = m_ScaleDisplay;
+			I_Display.Range = m_ScaleRange;
+		}
+
 		protected override void SetComponentDefaults()
 		{
 			ColorSections.Reset();

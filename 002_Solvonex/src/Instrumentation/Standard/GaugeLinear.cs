@@ -24,7 +24,7 @@ namespace Solvonex.Instrumentation.Standard
 	[DefaultEvent("ValueChanged")]
 	[DefaultProperty("Name")]
 	[Designer(typeof(GaugeLinearDesigner))]
-	[ToolboxBitmap(typeof(Solvonex.Instrumentation.Standard.ToolboxBitmaps.Access), "GaugeLinear.bmp")]
+	[ToolboxBitmap(typeof(Solvonex.Instrumentation.ToolboxBitmaps.Access), "GaugeLinear.bmp")]
 	[LicenseProvider(typeof(SolvonexLicenseProviderStd))]
 	public partial class GaugeLinear : ControlBase
 	{
@@ -311,6 +311,14 @@ namespace Solvonex.Instrumentation.Standard
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public ScaleDisplayLinear ScaleDisplay { get { return m_ScaleDisplay; } }
 		
+		/// <summary>
+		/// Attaches the gauge's handlers to an added pointer's value.
+		/// </summary>
+		void m_Pointers_ObjectAdded(object sender, ObjectEventArgs e)
+		{
+			(e.Object as PointerGaugeLinear).Value.Changing += new ValueDoubleEventHandler(OnValueBeforeChange);
+			(e.Object as PointerGaugeLinear).Value.Changed += new ValueDoubleEventHandler(OnValueChanged);
+		}
 		/// <summary>
 		/// Detaches the gauge's handlers from a removed pointer's value, so that pointer no longer
 		/// raises ValueChanged or ValueBeforeChange on this control.

@@ -212,5 +212,13 @@ namespace Solvonex.Instrumentation.Standard
             }
         }
         #endregion
+
+        #region Paint
+        protected override void DoPaint(PaintArgs p)
+        {
+            ((IOutline)Outline).Draw(p);
+            ScaleDraw.Draw(p, Segments, ScaleRange, ColorSections, Value.AsDouble);
+        }
+        #endregion
     }
 }

@@ -21,7 +21,7 @@ namespace Solvonex.Instrumentation.Standard
     [DefaultEvent("ValueChanged")]
     [Description("SevenSegmentAnalog")]
     [LicenseProvider(typeof(SolvonexLicenseProviderStd))]
-    [Designer(typeof(Solvonex.Design.SevenSegmentAnalogDesigner))]
+    [Designer(typeof(Solvonex.Design.SevenSegmentIntegerDesigner))]
     [System.ComponentModel.DesignerCategory("code")]
     public class SevenSegmentAnalog : SevenSegmentBase
     {

@@ -21,7 +21,7 @@ namespace Solvonex.Instrumentation.Standard
     [LicenseProvider(typeof(SolvonexLicenseProviderStd))]
     [ToolboxBitmapAttribute(typeof(ToolboxBitmaps.Access), "SevenSegmentBinary.bmp")]
     [DefaultPropertyAttribute("Name")]
-    [DesignerAttribute(typeof(Solvonex.Design.SevenSegmentBinaryDesigner))]
+    [DesignerAttribute(typeof(Solvonex.Design.SevenSegmentIntegerDesigner))]
     [System.ComponentModel.DesignerCategory("code")]
     public class SevenSegmentBinary : SevenSegmentBase
     {

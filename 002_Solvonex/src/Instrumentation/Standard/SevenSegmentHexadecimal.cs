@@ -83,6 +83,17 @@ namespace Solvonex.Instrumentation.Standard
 			return "Seven Segment Hexadecimal";
 		}
 
+		/// <summary>Creates the Value and passes its events on as this control's.
+		/// </summary>
+		protected override void CreateObjects()
+		{
+			base.CreateObjects();
+			m_Value = new ValueLong();
+			AddSubClass(Value);
+			Value.Changing += new ValueLongEventHandler(OnValueBeforeChange);
+			Value.Changed += new ValueLongEventHandler(OnValueChanged);
+		}
+
 		/// <summary>Function that is called when defaults should be set.
 		/// </summary>
 		protected override void SetDefaults()

@@ -19,7 +19,7 @@ namespace Solvonex.Instrumentation.Standard
 	/// <summary>
 	/// Default seven segment clock control.
 	/// </summary>
-	[DesignerAttribute(typeof(Solvonex.Design.SevenSegmentClockDesigner))]
+	[DesignerAttribute(typeof(Solvonex.Design.SevenSegmentIntegerDesigner))]
 	[Description("SevenSegmentClock")]
 	[LicenseProviderAttribute(typeof(Solvonex.Instrumentation.Standard.SolvonexLicenseProviderStd))]
 	[DefaultPropertyAttribute("Name")]

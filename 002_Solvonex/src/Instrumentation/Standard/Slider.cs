@@ -14,7 +14,7 @@ using Solvonex.Types;
 using Solvonex.Design;
 
 using Solvonex.Palette;
-using Solvonex.License;
+using Solvonex.Licensing;
 
 namespace Solvonex.Instrumentation.Standard
 {
@@ -630,11 +630,12 @@ namespace Solvonex.Instrumentation.Standard
 			// Clamp the value to the scale
 			double displayValue		= I_Display.ValueClamped(Value.AsDouble);
 
-			// Pointer area on the side of the scale direction
-			if (m_ScaleDisplay.Direction == SideDirection.Left)
+			// Pointer area on the side opposite the scale direction
+			if (m_ScaleDisplay.Direction == SideDirection.Right)
 			{
-				// With direction Left, the pointer strip sits at the left edge. EdgeRef is the
-				// strip edge facing the scale, from which ticks and labels are laid out.
+				// With direction Right the scale lies right of the pointer strip, which sits at the
+				// left edge. EdgeRef is the strip edge facing the scale, from which ticks and
+				// labels are laid out.
 				rect = new Rectangle(0, (int)p.Top, m_Pointer.Width, (int)p.Height);
 				edgeRef = rect.Right;
 			}

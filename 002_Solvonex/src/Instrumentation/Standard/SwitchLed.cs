@@ -60,6 +60,15 @@ namespace Solvonex.Instrumentation.Standard {
 		protected override string GetPlugInTitle() {
 			return "Switch Led";
 		}
+
+		protected override void CreateObjects() {
+			m_Value = new ValueBoolean(); AddSubClass(m_Value);
+			m_Indicator = new IndicatorSwitchLed(); AddSubClass(m_Indicator);
+			m_UIControl = new UIControlSwitchLed(); AddSubClass(m_UIControl);
+			m_TextLayout = new TextLayoutFull(); AddSubClass(m_TextLayout);
+			Value.Changing += OnValueBeforeChange;
+			Value.Changed += OnValueChanged;
+		}
 		#endregion
 
 

@@ -10,7 +10,7 @@ namespace Solvonex.Instrumentation.Standard
 	using System.Reflection;
 	using System.Windows.Forms.Design;
 	using System.Diagnostics;
-	using ToolboxBitmaps = Solvonex.ToolboxBitmaps;
+	using ToolboxBitmaps = Solvonex.Instrumentation.ToolboxBitmaps;
 	using Solvonex.Classes;
 	using Solvonex.Interfaces;
 	using Solvonex.Delegates;
@@ -89,6 +89,16 @@ namespace Solvonex.Instrumentation.Standard
 		protected override string GetPlugInTitle()
 		{
 			return "Switch Panel";
+		}
+
+		protected override void CreateObjects()
+		{
+			m_Panel = new SwitchPanelPanel(); AddSubClass(m_Panel);
+			m_Pointer = new PointerSwitchPanel(); AddSubClass(m_Pointer);
+			m_UIControl = new UIControlSwitchPanel(); AddSubClass(m_UIControl);
+			m_Value = new ValueInteger(); AddSubClass(m_Value);
+			m_Value.Changing += OnValueBeforeChange;
+			m_Value.Changed += OnValueChanged;
 		}
 
 		/// <summary>
@@ -457,6 +467,24 @@ namespace Solvonex.Instrumentation.Standard
 		}
 
 		#endregion
+
+		/// <summary>
+		/// The label panel across the top, then the knob centred in the square below it, turned
+		/// left, up or right (45 degrees apart) to the selected label. The label rectangles and the
+		/// knob centre are kept for the mouse handlers.
+		/// </summary>
+		protected override void DoPaint(PaintArgs p)
+		{
+			int index = Math.Max(0, Math.Min(Value.AsInteger, Panel.PositionCount == 2 ? 1 : 2));
+			float panelHeight = Panel.GetRequiredSize(p).Height;
+			((ISwitchPanelPanel)Panel).Draw(p, index);
+
+			m_PointerCenterPoint = new Point((int)p.CenterX, (int)(p.Top + (panelHeight + p.Height) / 2));
+			float compass = (Panel.PositionCount == 2) ? (index == 0 ? -45 : 45) : (index - 1) * 45;
+			((IPointerSwitchPanel)Pointer).Draw(p, m_PointerCenterPoint, (int)Math.Min(p.Width, p.Height - panelHeight) / 2, 90 - compass);
+
+			if (UIControl.FocusRectangleShow && Focused) p.DrawFocusRectangle(BackColor);
+		}
 
 		#region Firing events
 		private void OnValueChanged(object sender, ValueIntegerEventArgs e)

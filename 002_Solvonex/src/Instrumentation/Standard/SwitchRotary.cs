@@ -87,6 +87,18 @@ namespace Solvonex.Instrumentation.Standard
 			return "Switch Rotary";
 		}
 
+		protected override void CreateObjects()
+		{
+			m_Value = new ValueInteger(); AddSubClass(m_Value);
+			m_Pointer = new PointerSwitchRotary(); AddSubClass(m_Pointer);
+			m_ScaleRange = new ScaleRangeDiscreetAngular(); AddSubClass(m_ScaleRange);
+			m_ScaleDisplay = new ScaleDisplayDiscreetAngular(); AddSubClass(m_ScaleDisplay); m_ScaleDisplay.Range = m_ScaleRange;
+			m_UIControl = new UIControlSwitchRotary(); AddSubClass(m_UIControl);
+			m_Items = new ScaleDiscreetItemCollection(this);
+			Value.Changing += OnValueBeforeChange;
+			Value.Changed += OnValueChanged;
+		}
+
 		protected override void SetComponentDefaults()
 		{
 			Items.Reset();

@@ -70,6 +70,17 @@ namespace Solvonex.Instrumentation.Standard
             return "Switch Slider";
         }
 
+        protected override void CreateObjects()
+        {
+            m_Value = new ValueInteger(); AddSubClass(m_Value);
+            m_Pointer = new PointerSlider(); AddSubClass(m_Pointer);
+            m_ScaleDisplay = new ScaleDisplayDiscreetLinear(); AddSubClass(m_ScaleDisplay);
+            m_UIControl = new UIControlSwitchSlider(); AddSubClass(m_UIControl);
+            m_Items = new ScaleDiscreetItemCollection(this);
+            Value.Changing += OnValueBeforeChange;
+            Value.Changed += OnValueChanged;
+        }
+
         protected override void SetDefaults()
         {
             base.SetDefaults();

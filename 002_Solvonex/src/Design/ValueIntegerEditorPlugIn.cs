@@ -1,0 +1,76 @@
+using System.ComponentModel;
+
+namespace Solvonex.Design
+{
+	/// <summary>
+	/// Editor page for a ValueInteger: its whole number.
+	/// </summary>
+	[ToolboxItem(false)]
+	[DesignerCategory("Form")]
+	public class ValueIntegerEditorPlugIn : PlugInStandard
+	{
+		private Solvonex.Design.Plugin.EditorControls.EditBox AsIntegerEditBox;
+		private Solvonex.Design.Plugin.EditorControls.FocusLabel label1;
+		private System.ComponentModel.Container components = null;
+
+		public ValueIntegerEditorPlugIn()
+			: base()
+		{
+			InitializeComponent();
+		}
+
+		protected override void Dispose(bool disposing)
+		{
+			if (disposing)
+			{
+				if (components != null)
+				{
+					components.Dispose();
+				}
+			}
+			base.Dispose(disposing);
+		}
+
+		#region Component Designer generated code
+		/// <summary>
+		/// Required method for Designer support - do not modify
+		/// the contents of this method with the code editor.
+		/// </summary>
+		private void InitializeComponent()
+		{
+			this.AsIntegerEditBox = new Solvonex.Design.Plugin.EditorControls.EditBox();
+			this.label1 = new Solvonex.Design.Plugin.EditorControls.FocusLabel();
+			this.SuspendLayout();
+			// 
+			// label1
+			// 
+			this.label1.LoadingBegin();
+			this.label1.FocusControl = this.AsIntegerEditBox;
+			this.label1.Location = new System.Drawing.Point(86, 17);
+			this.label1.Name = "label1";
+			this.label1.Size = new System.Drawing.Size(34, 18);
+			this.label1.Text = "Value";
+			this.label1.LoadingEnd();
+			// 
+			// AsIntegerEditBox
+			// 
+			this.AsIntegerEditBox.LoadingBegin();
+			this.AsIntegerEditBox.Location = new System.Drawing.Point(120, 16);
+			this.AsIntegerEditBox.Name = "AsIntegerEditBox";
+			this.AsIntegerEditBox.PropertyName = "AsInteger";
+			this.AsIntegerEditBox.Size = new System.Drawing.Size(136, 20);
+			this.AsIntegerEditBox.TabIndex = 1;
+			this.AsIntegerEditBox.LoadingEnd();
+			// 
+			// ValueIntegerEditorPlugIn
+			// 
+			this.Controls.Add(this.label1);
+			this.Controls.Add(this.AsIntegerEditBox);
+			this.Name = "ValueIntegerEditorPlugIn";
+			this.Size = new System.Drawing.Size(432, 200);
+			this.Title = "Value Editor";
+			this.ResumeLayout(false);
+		}
+		#endregion
+	}
+}
