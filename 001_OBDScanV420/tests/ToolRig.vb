@@ -1,6 +1,9 @@
 Imports System.ComponentModel
 Imports System.IO.Ports
 
+' The tests share the program's module state, its form and the stand-in's link: one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Tests begin behind the licence check: the design-time licence context is set once, before any
 ''' control is made.
