@@ -64,3 +64,78 @@ Friend Class ToolRig
         Directory.Delete(Dir, True)
     End Sub
 End Class
+
+''' <summary>
+''' The main form shown as the program shows it (its Load runs start-up), against the stand-in of a
+''' ToolRig. Dialogs that open meanwhile (MsgBox, InputBox) are answered from Answers, and their
+''' prompts are kept in Prompts.
+''' </summary>
+Friend Class FormRig
+    Implements IDisposable
+
+    Public ReadOnly Tool As ToolRig
+    Public ReadOnly Form As frmOBDScanMain
+    Public ReadOnly Answers As New Queue(Of String)
+    Public ReadOnly Prompts As New List(Of String)
+    Private WithEvents dialogs As New Timer With {.Interval = 50}
+    Private WithEvents later As New Timer
+    Private laterButton As Button
+
+    Public Sub New(Optional ByVal toolArgs As String = "")
+        DesignTime.Enter()
+        Tool = New ToolRig(toolArgs)
+        dialogs.Start()
+        Form = New frmOBDScanMain()
+        Form.Show()
+    End Sub
+
+    Private Sub dialogs_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles dialogs.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If f Is Form OrElse Not f.Modal Then Continue For
+            Dim text As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim box As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+            If text Is Nothing Then
+                Prompts.Add(String.Join(" ", f.Controls.OfType(Of Label)().Select(Function(l) l.Text)))
+            Else
+                Prompts.Add(CStr(text.GetValue(f)))
+            End If
+            If Not box Is Nothing Then box.Text = If(Answers.Count > 0, Answers.Dequeue(), "")
+            f.AcceptButton.PerformClick()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Connects as the user does: the COM3 button (the stand-in's link) or the USB button.
+    ''' </summary>
+    Public Sub Connect(Optional ByVal usb As Boolean = False)
+        If usb Then
+            Form.Button3.PerformClick()
+        Else
+            Form.Button5.PerformClick()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Presses a button after some seconds, while the loop that another click started runs.
+    ''' </summary>
+    Public Sub ClickLater(ByVal button As Button, ByVal seconds As Double)
+        laterButton = button
+        later.Interval = CInt(seconds * 1000)
+        later.Start()
+    End Sub
+
+    Private Sub later_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles later.Tick
+        later.Stop()
+        laterButton.PerformClick()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        dialogs.Stop()
+        later.Stop()
+        Form.Close()
+        Form.Dispose()
+        dialogs.Dispose()
+        later.Dispose()
+        Tool.Dispose()
+    End Sub
+End Class
