@@ -26,10 +26,10 @@ Public Class CAN6X
         J1979(3) = "Fuel system 1 status:,Read,0,0x03,03,2"
         J1979(4) = "Calculated LOAD Value,Read,0,0x04,04,percent8,1"
         J1979(5) = "Engine Coolant Temperature,Read,0,0x05,05,tempC,1"
-        J1979(6) = "Short Term Fuel Trim - Bank 1,Read,0,0x06,06,percent8,1"
-        J1979(7) = "Long Term Fuel Trim - Bank 1,read,0,0x07,07,percent8,1"
-        J1979(8) = "Short Term Fuel Trim - Bank 2,read,0,0x08,08,percent8,1"
-        J1979(9) = "Long Term Fuel Trim – Bank 2,read,0,0x09,09,percent8,1"
+        J1979(6) = "Short Term Fuel Trim - Bank 1,Read,0,0x06,06,percent100,1"
+        J1979(7) = "Long Term Fuel Trim - Bank 1,read,0,0x07,07,percent100,1"
+        J1979(8) = "Short Term Fuel Trim - Bank 2,read,0,0x08,08,percent100,1"
+        J1979(9) = "Long Term Fuel Trim – Bank 2,read,0,0x09,09,percent100,1"
         J1979(10) = "Fuel Rail Pressure (gauge),read,0,0x0A,10,pressure3,1"
         J1979(11) = "Intake Manifold Absolute Pressure,read,0,0x0B,11,pressure1,1"
         J1979(12) = "Engine RPM,read,0,0x0C,12,RPM,2"
@@ -52,7 +52,7 @@ Public Class CAN6X
         J1979(29) = "Location of oxygen sensors,Read,0,0X1D,29,1"
         J1979(30) = "Auxiliary Input Status,Read,0,0X1E,30,1"
         J1979(31) = "Time Since Engine Start,Read,0,0X1F,31,time16,2"
-        J1979(33) = "Distance Travelled With MIL,Read,0,0x21,33,distance16,1"
+        J1979(33) = "Distance Travelled With MIL,Read,0,0x21,33,distance16,2"
         J1979(34) = "Fuel Rail Pressure relative,Read,0,0x22,34,pressure2,2"
         J1979(35) = "Fuel Rail Pressure,Read,0,0x23,35,pressure2,2"
         J1979(36) = "Bank 1 – Sensor 1 (wide range O2S),Read,0,0x24,36,lambda,4"
@@ -109,7 +109,8 @@ Public Class CAN6X
         OBDconv(7) = "k/H,speed,0,1,1,##0"
         OBDconv(8) = "Deg,Advance,-64,1,2,#0.0"
         OBDconv(9) = "g/s,Flow16,0,1,100,##0.0#"
-        OBDconv(10) = "V,O2volts,8,0.005,1,0.000"
+        ' O2 sensor PIDs give two bytes, the volts byte and a trim byte: /256 leaves volts * 0.005.
+        OBDconv(10) = "V,O2volts,0,0.005,256,0.000"
         OBDconv(11) = "sec,time16,0,1,1,###000"
         OBDconv(12) = "km,distance16,0,1,1,#####0"
         OBDconv(13) = "kPa,pressure2,0,0.079,1,###0.0##"
@@ -122,7 +123,7 @@ Public Class CAN6X
         OBDconv(18) = "C,CATTEMP,-40,1,10,###000"
         OBDconv(19) = "V,volts16b,0,1,1000,#0.000"
         OBDconv(20) = "%,ABSload,1,100,255,##0"
-        OBDconv(21) = "min,minutes,1,1,1,####00"
+        OBDconv(21) = "min,minutes,0,1,1,####00"
     End Sub
 
     ''' <summary>
@@ -229,8 +230,8 @@ Public Class CAN6X
             conv_mult = CDbl(str_arr(3))
             conv_div = CDbl(str_arr(4))
             conv_offset = CDbl(str_arr(2))
-            ' Only where the offset exceeds 1, which in OBDconv means O2volts and special1, raw
-            ' values above 32767 become negative. special1 raw 32768 becomes -32768, giving -32768
+            ' Only where the offset exceeds 1, which in OBDconv means special1, raw values above
+            ' 32767 become negative. special1 raw 32768 becomes -32768, giving -32768
             ' / 4 + 32767 = 24575 Pa.
             If conv_offset > 1 AndAlso pid_val > 32767 Then
                 pid_val = pid_val - 65536
@@ -304,8 +305,8 @@ Public Class CAN6X
         Return pid_converter
     End Function
     ''' <summary>
-    ''' Expects hex text. After alignment it needs at least 66 characters and yields 26 bytes from
-    ''' the spans 10-19, 22-35, 38-51 and 52-65.
+    ''' Expects hex text. After alignment it needs at least 68 characters and yields 26 bytes from
+    ''' the spans 10-19, 22-35, 38-51 and 54-67.
     ''' </summary>
     Private Function buffer_prep(ByVal buf As String, ByVal buf_len As Integer) As String
         Static t_string As String
@@ -322,7 +323,7 @@ Public Class CAN6X
         t_string = buf.Substring(10, 10)
         t_string = t_string & buf.Substring(22, 14)
         t_string = t_string & buf.Substring(38, 14)
-        t_string = t_string & buf.Substring(52, 14)
+        t_string = t_string & buf.Substring(54, 14)
         buf = ""
         ' convert ascii string to buffer
         For y = 0 To 25

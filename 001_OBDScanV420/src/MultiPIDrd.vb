@@ -154,7 +154,7 @@ Public Class MultiPIDrd
         J1979(29) = "Location of oxygen sensors,Read,0,0X1D,29,1"
         J1979(30) = "Auxiliary Input Status,Read,0,0X1E,30,1"
         J1979(31) = "Time Since Engine Start,Read,0,0X1F,31,time16,2"
-        J1979(33) = "Distance Travelled With MIL,Read,0,0x21,33,distance16,1"
+        J1979(33) = "Distance Travelled With MIL,Read,0,0x21,33,distance16,2"
         J1979(34) = "Fuel Rail Pressure relative,Read,0,0x22,34,pressure2,2"
         J1979(35) = "Fuel Rail Pressure,Read,0,0x23,35,pressure2,2"
         J1979(36) = "Bank 1 – Sensor 1 (wide range O2S),Read,0,0x24,36,lambda,4"
@@ -231,7 +231,7 @@ Public Class MultiPIDrd
         OBDconv(18) = "C,CATTEMP,-40,1,10,###000"
         OBDconv(19) = "V,volts16b,0,1,1000,#0.000"
         OBDconv(20) = "%,ABSload,1,100,255,##0"
-        OBDconv(21) = "min,minutes,1,1,1,####00"
+        OBDconv(21) = "min,minutes,0,1,1,####00"
         OBDconv(22) = "%,percentFT,-100,100,128,P"
 
     End Sub

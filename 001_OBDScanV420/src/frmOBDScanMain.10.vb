@@ -145,7 +145,8 @@ Partial Public Class frmOBDScanMain
         bNOFreeze = False
         strMode = "02"
         intMode2_offset = 1
-        trash = get_ecu_PID(strMode, "00", "0A")
+        ' Ten bytes with the frame number; get_ecu_PID takes the count as decimal text.
+        trash = get_ecu_PID(strMode, "00", "10")
         If Mid(trash, 2, 2) = "FF" Or Mid(trash, 2, 1) = "S" Then
             Text1.Text = "ECU Timeout"
         Else

@@ -418,6 +418,10 @@ shoot:
 
         bNOFreeze = False
 
+        ' The wide-band sensor and the AFR tab are found again for the ECU being scanned.
+        AF_pid = 0
+        TabPage3.Enabled = False
+
         STFT1 = False
         STFT2 = False
         LTFT1 = False

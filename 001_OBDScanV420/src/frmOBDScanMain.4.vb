@@ -403,10 +403,8 @@ Partial Public Class frmOBDScanMain
         Dim data As String
         Dim A As Single
 
-        ' This request uses fixed mode "01" and "06" and always reads at position 12. It ignores
-        ' strMode and intMode2_offset.
-        data = get_ecu_PID("01", "0E", "06")
-        data = Mid(data, 12, 2)
+        data = get_ecu_PID(strMode, "0E", "0" & Mid(Str(6 + intMode2_offset), 2, 1))
+        data = Mid(data, 12 + (intMode2_offset * 2), 2)
         A = conv_hex(data)
         ' Example: A = 150 gives 150 / 2 - 64 = 11.0 degrees. Any A below 128 gives a negative
         ' advance.
@@ -428,8 +426,8 @@ Partial Public Class frmOBDScanMain
         Dim A As Double
         Dim B As Single
 
-        data = get_ecu_PID("01", "0F", "06")
-        data = Mid(data, 12, 2)
+        data = get_ecu_PID(strMode, "0F", "0" & Mid(Str(6 + intMode2_offset), 2, 1))
+        data = Mid(data, 12 + (intMode2_offset * 2), 2)
         A = conv_hex(data)
         ' Readings above 150 are replaced by 20 before conversion, so they show as -20 Deg C or
         ' -4.0 Deg F.
@@ -462,10 +460,10 @@ Partial Public Class frmOBDScanMain
         Dim strMSG, data As String
         Dim A, B As Single
 
-        strMSG = get_ecu_PID("01", "10", "07")
-        data = Mid(strMSG, 12, 2)
+        strMSG = get_ecu_PID(strMode, "10", "0" & Mid(Str(7 + intMode2_offset), 2, 1))
+        data = Mid(strMSG, 12 + (intMode2_offset * 2), 2)
         A = conv_hex(data)
-        data = Mid(strMSG, 14, 2)
+        data = Mid(strMSG, 14 + (intMode2_offset * 2), 2)
         B = conv_hex(data)
         ' Example: A = 1 and B = 244 give 500 / 100 = 5.00 gm/sec, and OA0 gets a quarter of that,
         ' 1.25.

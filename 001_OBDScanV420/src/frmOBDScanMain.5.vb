@@ -667,10 +667,11 @@ Scan:
                 Exit Sub
             End If
 
+            ' A reply that starts with "V" is read as it is. Otherwise characters are dropped until
+            ' a "V" with PID echo "20" is found; if none is, the string runs out, Substring throws
+            ' and the handler shows "Error in PID 20".
+            If (Mid(temp1, 1, 1) = "V") Then GoTo LoopBack2
 NextChar2:
-            ' Always drops at least one character before looking for "V"; if no "V" with PID echo
-            ' "20" is found, the string runs out, Substring throws and the handler shows "Error in
-            ' PID 20".
             temp1 = temp1.Substring(1, temp1.Length - 1)
             If (Mid(temp1, 1, 1) <> "V") Then
                 GoTo NextChar2

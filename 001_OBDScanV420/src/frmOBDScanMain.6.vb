@@ -465,7 +465,7 @@ Partial Public Class frmOBDScanMain
 		' request runs.
 		AF_pid = "24"
 		OA0 = get_O2_WR_lambda("01", "24")
-		OA1 = Format(Str(OA0), " 0.000")
+		OA1 = Format(OA0.ToString(" 0.000"), "")
 		OA2 = " Lambda"
 		OA3 = "O2S1 Sensor" & " ----------- "
 		get_O2S1_WR_lambda = OA1

@@ -427,7 +427,7 @@ Partial Public Class frmOBDScanMain
         ' 5.
         If pcm_ar(4) > 0 Then
             'record = ASCII hex codes reported
-            For recsi = 5 To pcm_ar(4) * 2 + 5 Step 2
+            For recsi = 5 To pcm_ar(4) * 2 + 3 Step 2
                 h1 = pcm_ar(recsi)
                 h2 = pcm_ar(recsi + 1)
                 process_code(h1, h2)
@@ -445,7 +445,7 @@ Partial Public Class frmOBDScanMain
 
             If tcs_ar(4) > 0 Then
                 'record = ASCII hex codes reported
-                For recsi = 5 To tcs_ar(4) * 2 + 5 Step 2
+                For recsi = 5 To tcs_ar(4) * 2 + 3 Step 2
                     h1 = tcs_ar(recsi)
                     h2 = tcs_ar(recsi + 1)
                     process_code(h1, h2)

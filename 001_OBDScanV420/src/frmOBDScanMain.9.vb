@@ -14,6 +14,7 @@ Partial Public Class frmOBDScanMain
         txtTRIG.Text = ""
         lblTRIG.Text = "Enter Minutes (1-60)"
 L0:
+        On Error GoTo -1 ' the handled error ends here, so a further wrong entry comes back to L0 too
         Dim mmm As String
         Dim vvv As Single
         Do
@@ -48,6 +49,7 @@ L0:
         txtTRIG.Text = ""
         lblTRIG.Text = "Enter Speed (1-120)"
 L0:
+        On Error GoTo -1
         Dim mmm As String
         Dim vvv As Single
         Do
@@ -78,6 +80,7 @@ L0:
         txtTRIG.Text = ""
         lblTRIG.Text = "Enter RPM (1-12,000)"
 L0:
+        On Error GoTo -1
         Dim mmm As String
         Dim vvv As Single
         Do
