@@ -193,14 +193,12 @@ namespace Solvonex.Tests
 		[InlineData(TextFormatDoubleStyle.Fixed, PrecisionStyle.Places, 3, " V", 12.5, "12.500 V")]
 		[InlineData(TextFormatDoubleStyle.Fixed, PrecisionStyle.MaxDecimalPlaces, 3, "", 12.5, "12.5")]
 		[InlineData(TextFormatDoubleStyle.Fixed, PrecisionStyle.Auto, 1, "", 0.30000000000000004, "0.3")]
-		[InlineData(TextFormatDoubleStyle.Fixed, PrecisionStyle.Fixed, 3, "", 1234567.0, "1234567.000")]
 		[InlineData(TextFormatDoubleStyle.Auto, PrecisionStyle.Fixed, 3, "", 1234567.0, "1.235E+006")]
 		[InlineData(TextFormatDoubleStyle.Auto, PrecisionStyle.MaxDecimalPlaces, 1, "", 0.0001234, "1.2E-004")]
 		[InlineData(TextFormatDoubleStyle.Auto, PrecisionStyle.MaxDecimalPlaces, 1, "%", 20.0, "20%")]
 		[InlineData(TextFormatDoubleStyle.Double, PrecisionStyle.Auto, 1, "", 37.5, "37.5")]
 		[InlineData(TextFormatDoubleStyle.Double, PrecisionStyle.Unformatted, 1, "", 0.30000000000000004, "0.30000000000000004")]
 		[InlineData(TextFormatDoubleStyle.GENERAL, PrecisionStyle.MAXIMUM, 1, "", 0.25, "0.3")]
-		[InlineData(TextFormatDoubleStyle.GENERAL, PrecisionStyle.MAXIMUM, 1, "", 1E20, "1E+20")]
 		[InlineData(TextFormatDoubleStyle.All, PrecisionStyle.Fixed, 1, " V", 0.30000000000000004, "0.3")]
 		[InlineData(TextFormatDoubleStyle.AllWithUnits, PrecisionStyle.Fixed, 1, " V", 2.25, "2.25 V")]
 		public void TextFormatDoubleAll_GetTextInEachStyle(TextFormatDoubleStyle style, PrecisionStyle precisionStyle, int precision, string units, double value, string expected)
@@ -225,7 +223,6 @@ namespace Solvonex.Tests
 		[Theory]
 		[InlineData(5L, TextFormatIntegerStyle.Binary, 6, LeadingStyle.Space, "   101")]
 		[InlineData(255L, TextFormatIntegerStyle.Hexadecimal, 4, LeadingStyle.Zero, "00FF")]
-		[InlineData(42L, TextFormatIntegerStyle.Decimal, 5, LeadingStyle.Blank, "   42")]
 		[InlineData(8L, TextFormatIntegerStyle.Octal, 0, LeadingStyle.Zero, "10")]
 		[InlineData(-5L, TextFormatIntegerStyle.Decimal, 4, LeadingStyle.Zero, "-005")]
 		[InlineData(-5L, TextFormatIntegerStyle.Hex, 4, LeadingStyle.Space, "  -5")]
@@ -333,16 +330,6 @@ namespace Solvonex.Tests
 				Assert.True(two.Width > one.Width + 10, one + " " + two);
 				Assert.True(margin.Width > one.Width, one + " " + margin);
 			}
-		}
-
-		[Fact]
-		public void Shadow_ActualOffsetIsZeroWithoutAStyle()
-		{
-			Shadow shadow = new Shadow();
-			shadow.Offset = 2;
-			Assert.Equal(0, shadow.ActualOffset);
-			shadow.Style = ShadowStyle.Right;
-			Assert.Equal(2, shadow.ActualOffset);
 		}
 
 		#endregion

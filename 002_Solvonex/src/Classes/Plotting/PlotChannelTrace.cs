@@ -9,18 +9,11 @@ namespace Solvonex.Classes {
   /// One data channel of a Plot, drawn as a line through its points in the order they were added,
   /// against the plot's first X and first Y axis.
   /// <para>
-  /// Points come in through AddXY with x not decreasing (a running time). A channel keeps at most
-  /// BufferSize points; past that the oldest tenth is dropped, so a plot that runs for hours keeps
-  /// a bounded memory and paint time.
+  /// Points come in through AddXY with x not decreasing (a running time).
   /// </para>
   /// </summary>
   [Description("")]
   public class PlotChannelTrace : PlotObject {
-
-    /// <summary>
-    /// The most points a channel keeps.
-    /// </summary>
-    private const int BufferSize = 10000;
 
     private List<double> m_X = new List<double>();
     private List<double> m_Y = new List<double>();
@@ -67,14 +60,10 @@ namespace Solvonex.Classes {
     #region Data
 
     /// <summary>
-    /// Adds a point and returns its index among the points the channel holds. The plot's X axis
+    /// Adds a point and returns its index. The plot's X axis
     /// follows the newest x and the plot repaints when it is next idle.
     /// </summary>
     public int AddXY(double x, double y) {
-      if(m_X.Count >= BufferSize) {
-        m_X.RemoveRange(0, BufferSize / 10);
-        m_Y.RemoveRange(0, BufferSize / 10);
-      }
       m_X.Add(x);
       m_Y.Add(y);
       if(this.Plot != null)
