@@ -155,5 +155,28 @@ namespace Solvonex.Tests
 				"True integer before 0", "True integer changed 7",
 				"True double changed" }, events);
 		}
+
+		/// <summary>
+		/// A label linked to its field moves to the field's left, but not while loading, where the
+		/// designer's code gives the label's place itself (editor pages link before placing the field).
+		/// </summary>
+		[Fact]
+		public void LabelMovesLeftOfItsFocusControlUnlessLoading()
+		{
+			using (Label loaded = new Label())
+			using (Label linked = new Label())
+			using (TextBox box = new TextBox())
+			{
+				loaded.LoadingBegin();
+				loaded.Location = new Point(8, 10);
+				loaded.FocusControl = box;
+				loaded.LoadingEnd();
+				box.Location = new Point(200, 40);
+				linked.FocusControl = box;
+
+				Assert.Equal(new Point(8, 10), loaded.Location);
+				Assert.True(linked.Right < box.Left && linked.Right > box.Left - 20, linked.Bounds.ToString());
+			}
+		}
 	}
 }

@@ -269,11 +269,12 @@ namespace Solvonex.Instrumentation.Standard
             set
             {
                 // Assigning the same control does nothing. Assigning null clears the link without
-                // moving the label.
+                // moving the label, and so does a link made while loading, where the label's own
+                // Location is already given.
                 if (FocusControl != value)
                 {
                     m_FocusControl = value;
-                    if (FocusControl != null)
+                    if (FocusControl != null && !Loading)
                         RepositionControl();
                 }
             }
