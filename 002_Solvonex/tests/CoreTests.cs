@@ -298,5 +298,27 @@ namespace Solvonex.Tests
 				Assert.Equal(new Size(54, 70), g.Size);
 			}
 		}
+
+		/// <summary>
+		/// A control's finalizer, run while the control still stands on a shown form, releases only
+		/// what is its own: the control is not torn down and stays on the form.
+		/// </summary>
+		[Fact]
+		public void FinalizerLeavesAnUndisposedControlOnItsForm()
+		{
+			foreach (Type type in typeof(Solvonex.Instrumentation.Standard.Label).Assembly.GetTypes())
+			{
+				System.Reflection.MethodInfo finalize = type.GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.DeclaredOnly);
+				if (finalize == null || !typeof(Control).IsAssignableFrom(type)) continue;
+				using (Form form = new Form())
+				{
+					Control control = (Control)Activator.CreateInstance(type);
+					form.Controls.Add(control);
+					form.Show();
+					finalize.Invoke(control, null);
+					Assert.True(form == control.Parent, type.Name);
+				}
+			}
+		}
 	}
 }

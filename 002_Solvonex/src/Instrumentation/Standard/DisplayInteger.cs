@@ -45,7 +45,7 @@ namespace Solvonex.Instrumentation.Standard
 		// Destructor
 		~DisplayInteger()
 		{
-			Dispose();
+			Dispose(false);
 		}
 
 		protected override void Dispose( bool disposing )

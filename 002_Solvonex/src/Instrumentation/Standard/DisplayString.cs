@@ -36,7 +36,7 @@ namespace Solvonex.Instrumentation.Standard
 
         ~DisplayString()
         {
-            base.Dispose();
+            Dispose(false);
         }
 
         /// <summary>

@@ -36,7 +36,7 @@ namespace Solvonex.Instrumentation.Standard
 
         ~EditDouble()
         {
-            base.Dispose();
+            Dispose(false);
         }
 
         protected override void Dispose(bool disposing)

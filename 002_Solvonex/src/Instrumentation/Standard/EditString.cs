@@ -35,7 +35,7 @@ namespace Solvonex.Instrumentation.Standard
 
         ~EditString()
         {
-            base.Dispose();
+            Dispose(false);
         }
 
         protected override void Dispose(bool disposing)

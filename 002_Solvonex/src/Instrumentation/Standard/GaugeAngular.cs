@@ -40,7 +40,7 @@ namespace Solvonex.Instrumentation.Standard
 
 		~GaugeAngular()
 		{
-			Dispose();
+			Dispose(false);
 		}
 
 		protected override void Dispose(bool disposing)

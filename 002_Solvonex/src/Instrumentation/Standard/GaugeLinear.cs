@@ -50,7 +50,7 @@ namespace Solvonex.Instrumentation.Standard
 
 		~GaugeLinear()
 		{
-			Dispose();
+			Dispose(false);
 		}
 
 		protected override void Dispose(bool disposing)

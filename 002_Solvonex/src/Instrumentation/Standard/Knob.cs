@@ -51,7 +51,7 @@ namespace Solvonex.Instrumentation.Standard
 		
 		~Knob ()
 		{
-			Dispose ();
+			Dispose ( false );
 		}
 
 		protected override void Dispose ( bool disposing )

@@ -47,7 +47,7 @@ namespace Solvonex.Instrumentation.Standard
 
         ~Label()
         {
-            Dispose();
+            Dispose(false);
             return;
         }
 

@@ -45,7 +45,7 @@ namespace Solvonex.Instrumentation.Standard
 
         ~Led()
         {
-            Dispose();
+            Dispose(false);
             return;
         }
 

@@ -36,7 +36,7 @@ namespace Solvonex.Instrumentation.Standard
         }
         ~LedBar()
         {
-            Dispose();
+            Dispose(false);
         }
 
         protected override PlugInStandard GetPlugIn()

@@ -36,7 +36,7 @@ namespace Solvonex.Instrumentation.Standard
         }
         ~LedSpiral()
         {
-            Dispose();
+            Dispose(false);
         }
 
         protected override PlugInStandard GetPlugIn()

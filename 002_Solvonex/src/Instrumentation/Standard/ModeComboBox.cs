@@ -34,7 +34,7 @@ namespace Solvonex.Instrumentation.Standard
         }
         ~ModeComboBox()
         {
-            Dispose();
+            Dispose(false);
         }
 
         protected override PlugInStandard GetPlugIn()

@@ -41,7 +41,7 @@ namespace Solvonex.Instrumentation.Standard
         //Destructor
         ~SevenSegmentAnalog()
         {
-            Dispose();
+            Dispose(false);
         }
 
         #endregion Constructors

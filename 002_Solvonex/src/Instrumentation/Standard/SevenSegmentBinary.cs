@@ -39,7 +39,7 @@ namespace Solvonex.Instrumentation.Standard
 
         ~SevenSegmentBinary()
         {
-            Dispose();
+            Dispose(false);
         }
 
         #endregion Constructors

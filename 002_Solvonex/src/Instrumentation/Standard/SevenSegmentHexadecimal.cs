@@ -49,7 +49,7 @@ namespace Solvonex.Instrumentation.Standard
 		/// </summary>
 		~SevenSegmentHexadecimal() 
 		{
-			Dispose();
+			Dispose(false);
 		}
 
         /// <summary>Dispose of the object.

@@ -51,7 +51,7 @@ namespace Solvonex.Instrumentation.Standard
 		/// </summary>
 		~SevenSegmentInteger() 
 		{
-			Dispose();
+			Dispose(false);
 		}
 
         /// <summary>Dispose of the object.

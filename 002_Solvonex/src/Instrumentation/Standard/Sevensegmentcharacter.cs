@@ -46,7 +46,7 @@ namespace Solvonex.Instrumentation.Standard
 		
 		~SevenSegmentCharacter()
 		{
-			Dispose();
+			Dispose(false);
 		}
 		
 		protected override void Dispose(bool disposing)

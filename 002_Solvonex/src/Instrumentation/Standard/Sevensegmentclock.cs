@@ -65,7 +65,7 @@ namespace Solvonex.Instrumentation.Standard
 		
 		~SevenSegmentClock()
 		{
-			Dispose();
+			Dispose(false);
 		}
 		
 		protected override void Dispose(bool disposing)

@@ -54,7 +54,7 @@ namespace Solvonex.Instrumentation.Standard
 		// Destructor.
 		~Slider()
 		{
-			Dispose();
+			Dispose(false);
 		}
 
 		// Clean up resources.

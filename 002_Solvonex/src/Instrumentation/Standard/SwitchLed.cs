@@ -41,7 +41,7 @@ namespace Solvonex.Instrumentation.Standard {
 		}
 
 		~SwitchLed() {
-			Dispose();
+			Dispose(false);
 		}
 
 		protected override void Dispose(bool disposing) {

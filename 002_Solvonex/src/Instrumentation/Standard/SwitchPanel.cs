@@ -58,7 +58,7 @@ namespace Solvonex.Instrumentation.Standard
 		/// </summary>
 		~SwitchPanel()
 		{
-			Dispose();
+			Dispose(false);
 		}		
 
 		/// <summary>

@@ -54,7 +54,7 @@ namespace Solvonex.Instrumentation.Standard
 
 		~SwitchRotary()
 		{
-			base.Dispose();
+			Dispose(false);
 		}
 
 		protected override void Dispose(bool disposing)

@@ -46,7 +46,7 @@ namespace Solvonex.Instrumentation.Standard
 
         ~SwitchSlider()
         {
-            Dispose();
+            Dispose(false);
         }
 
         protected override void Dispose(bool disposing)

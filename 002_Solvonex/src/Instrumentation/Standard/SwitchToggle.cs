@@ -28,7 +28,7 @@ namespace Solvonex.Instrumentation.Standard
 		
 		~SwitchToggle()
 		{
-			Dispose();
+			Dispose(false);
 		}
 		
 		protected override void Dispose(bool disposing)

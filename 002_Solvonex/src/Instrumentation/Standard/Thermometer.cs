@@ -44,7 +44,7 @@ namespace Solvonex.Instrumentation.Standard
 
         ~Thermometer()
         {
-            Dispose();
+            Dispose(false);
         }
 
         /// <summary>
