@@ -96,6 +96,12 @@ namespace Solvonex.Tests
 					Assert.True(Near(Color.DarkGoldenrod, PixelAt(b, g, shown + 3, 120)), "background beside " + value);
 				}
 				Assert.Equal(-5, g.Value.AsDouble);
+
+				// With no pointer there is no value, and the property grid finds nothing to keep or reset.
+				g.Pointers.Clear();
+				System.ComponentModel.PropertyDescriptor property = System.ComponentModel.TypeDescriptor.GetProperties(g)["Value"];
+				Assert.False(property.ShouldSerializeValue(g));
+				property.ResetValue(g);
 			}
 		}
 

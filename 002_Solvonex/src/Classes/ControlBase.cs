@@ -46,12 +46,12 @@ namespace Solvonex.Classes {
 
     private bool m_DefaultReadBack;
     /// <summary>
-    /// The getter returns only the local field, while the setter pushes the value to every
-    /// registered subclass and never stores it locally.
+    /// The setter stores the value and pushes it to every registered subclass.
     /// </summary>
     private bool DefaultReadBack {
       get { return m_DefaultReadBack; }
       set {
+        m_DefaultReadBack = value;
         if(m_SubClassList != null) {
           foreach(IPropertyDefaults P in m_SubClassList) {
             P.DefaultReadBack = value;

@@ -226,7 +226,7 @@ namespace Solvonex.Instrumentation.Standard
         protected override void DoPaint(PaintArgs p)
         {
  			string str = TextFormatting.GetText(m_Value.AsLong);
-			TextLayout.Draw(p.Graphics, Font, new SolidBrush(ForeColor), str, p.DrawRectangle);
+			TextLayout.Draw(p.Graphics, Font, p.Brush(ForeColor), str, p.DrawRectangle);
        }
 	}
 }

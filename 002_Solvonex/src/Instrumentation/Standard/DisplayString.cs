@@ -214,7 +214,7 @@ namespace Solvonex.Instrumentation.Standard
 
         protected override void DoPaint(PaintArgs p)
         {
-            this.TextLayout.Draw(p.Graphics, this.Font, new SolidBrush(this.ForeColor), this.Value.AsString, p.DrawRectangle);
+            this.TextLayout.Draw(p.Graphics, this.Font, p.Brush(this.ForeColor), this.Value.AsString, p.DrawRectangle);
         }
     }
 }

@@ -240,7 +240,11 @@ namespace Solvonex.Instrumentation.Standard
 				rs = I_Display.RequiredSize;
 
 				if (rs.Width >= innerWidth || rs.Height >= innerHeight)
+				{
+					// Keep the last radius that fitted.
+					radius = Math.Max(0, radius - 1);
 					break;
+				}
 
 				radius = i;
 			}
@@ -349,11 +353,12 @@ namespace Solvonex.Instrumentation.Standard
 		// Value...
 		private bool ShouldSerializeValue()
 		{
-			return ((ISubClassBase)Value).ShouldSerialize();
+			return Value != null && ((ISubClassBase)Value).ShouldSerialize();
 		}
 		private void ResetValue()
 		{
-			((ISubClassBase)Value).ResetToDefault();
+			if (Value != null)
+				((ISubClassBase)Value).ResetToDefault();
 		}
 		/// <summary>
 		/// Hidden from serialization because the value is already written out with the Pointers

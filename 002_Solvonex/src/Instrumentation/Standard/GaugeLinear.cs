@@ -229,11 +229,12 @@ namespace Solvonex.Instrumentation.Standard
 
 		bool ShouldSerializeValue()
 		{
-			return Value.ShouldSerialize();
+			return Value != null && Value.ShouldSerialize();
 		}
 		void ResetValue()
 		{
-			Value.ResetToDefault();
+			if (Value != null)
+				Value.ResetToDefault();
 		}
 		
 		/// <summary>

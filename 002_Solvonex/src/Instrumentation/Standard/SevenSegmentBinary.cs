@@ -273,7 +273,8 @@ namespace Solvonex.Instrumentation.Standard
             #region Draw the Value
 
             //the value does not fit into the digits
-            toggle = Convert.ToString(Math.Abs(this.Value.AsLong), 2).Length > DigitCount;
+            //(long.MinValue has no positive counterpart; its own binary text is that of its magnitude)
+            toggle = Convert.ToString(this.Value.AsLong == long.MinValue ? long.MinValue : Math.Abs(this.Value.AsLong), 2).Length > DigitCount;
 
             //Each digit is next to each other so we need to calc. the sharable digit width
             digit_width = ((int)p.Width - this.DigitSpacing * (DigitCount - 1)) / DigitCount;

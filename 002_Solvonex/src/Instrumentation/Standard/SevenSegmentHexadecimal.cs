@@ -319,7 +319,8 @@ namespace Solvonex.Instrumentation.Standard
 
 			// Overflow is judged on the number of hex digits in the magnitude. Example: 0x1234567
 			// has 7 digits, so with DigitCount 6 every cell shows an arrow instead.
-			string sNumber = Convert.ToString(Math.Abs(Value.AsLong), 16);
+			// long.MinValue has no positive counterpart; its own hex text is that of its magnitude.
+			string sNumber = Convert.ToString(Value.AsLong == long.MinValue ? long.MinValue : Math.Abs(Value.AsLong), 16);
             bool bExceeded = sNumber.Length > DigitCount;
             // Integer division leaves spare pixels, and nLeft splits them to centre the row.
             // Example: width 108, spacing 2 and 6 digits give a cell width of 98 / 6 = 16 and

@@ -383,7 +383,8 @@ namespace Solvonex.Instrumentation.Standard
             }
 
 			//Determines if the number is larger than the number of digits can express
-            long check_unsigned = Math.Abs(Value.AsLong);
+			//(long.MinValue, which has no positive counterpart, counts as long.MaxValue: the same 19 digits)
+            long check_unsigned = Value.AsLong == long.MinValue ? long.MaxValue : Math.Abs(Value.AsLong);
             // The sign has its own cell, so only the magnitude is converted, checked for length
             // and formatted.
             string sNumber = Convert.ToString(check_unsigned, 10);

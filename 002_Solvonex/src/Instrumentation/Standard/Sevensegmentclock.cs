@@ -367,7 +367,7 @@ namespace Solvonex.Instrumentation.Standard
 		/// </summary>
 		private void DrawBlock(Solvonex.Classes.PaintArgs p, ref bool NeedsColon, int Value, int Length, bool NeedsPeriod)
 		{
-			if (NeedsPeriod)
+			if (NeedsPeriod && NeedsColon)
 			{
 				Segment7Character c = Segment7Character.DecimalPoint;
 				

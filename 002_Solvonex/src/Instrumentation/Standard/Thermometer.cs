@@ -584,6 +584,7 @@ namespace Solvonex.Instrumentation.Standard
                 innerBulbRef.SurroundColors = new Color[1] { cColor1 };
 
                 p.Graphics.FillPath(innerBulbRef, innerCirclePath);
+                innerBulbRef.Dispose();
             }
 
             p.Graphics.DrawEllipse(p.Pen(cColor1), rectRawBulb);
