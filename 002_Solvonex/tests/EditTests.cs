@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.Globalization;
 using System.Reflection;
 using System.Windows.Forms;
 using Xunit;
@@ -149,6 +150,36 @@ namespace Solvonex.Tests
 				box.Type("7\r");
 				Assert.Equal(7.0, box.Value.AsDouble);
 				Assert.Equal(7.0.ToString("F3") + " V", box.Text);
+
+				// Text that is no number keeps the value and shows it again.
+				box.Type("-\r");
+				box.Type("1.2.3\r");
+				Assert.Equal(7.0, box.Value.AsDouble);
+				Assert.Equal(7.0.ToString("F3") + " V", box.Text);
+			}
+		}
+
+		[Fact]
+		public void EditDouble_ReadsBackTheDecimalCommaItShows()
+		{
+			CultureInfo culture = CultureInfo.CurrentCulture;
+			CultureInfo.CurrentCulture = new CultureInfo("de-DE");
+			try
+			{
+				TypedDouble box = new TypedDouble();
+				using (Show(box))
+				{
+					box.Value.AsDouble = 12.5;
+					Assert.Equal("12,500", box.Text);
+					box.Type("\r");
+					Assert.Equal(12.5, box.Value.AsDouble);
+					box.Type("2,25\r");
+					Assert.Equal(2.25, box.Value.AsDouble);
+				}
+			}
+			finally
+			{
+				CultureInfo.CurrentCulture = culture;
 			}
 		}
 

@@ -208,8 +208,8 @@ namespace Solvonex.Instrumentation.Standard
             if ((e.KeyChar >= '0') && (e.KeyChar <= '9'))
                 allow = true;
 
-            // Decimal point is always allowed.
-            if (e.KeyChar == '.')
+            // The culture's decimal separator, which the shown text uses, is always allowed.
+            if (e.KeyChar == CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator[0])
                 allow = true;
 
             // Negative symbol also allowed.
@@ -222,10 +222,11 @@ namespace Solvonex.Instrumentation.Standard
         // Update the value property from the text.
         protected override void UpdateValue()
         {
-            // Only digits, '.' and '-' are kept, so units text is stripped before parsing. For
-            // example, "12.500 V" becomes "12.500".
+            // Only digits, the culture's decimal separator and '-' are kept, so units text is
+            // stripped before parsing. For example, "12.500 V" becomes "12.500".
             StringBuilder tmp = new StringBuilder();
             bool allow;
+            double parsed;
 
             // Go through all of the characters we are allowed.
             // and update the value property.
@@ -235,7 +236,7 @@ namespace Solvonex.Instrumentation.Standard
                 allow = false;
                 if ((this.Text[i] >= '0') && (this.Text[i] <= '9'))
                     allow = true;
-                if (this.Text[i] == '.')
+                if (this.Text[i] == CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator[0])
                     allow = true;
                 if (this.Text[i] == '-')
                     allow = true;
@@ -245,10 +246,11 @@ namespace Solvonex.Instrumentation.Standard
                 }
             }
 
-            // Don't convert an empty string.
-            if (tmp.Length > 0)
+            // Don't convert an empty string. Text that is no number, such as a lone "-", keeps
+            // the value.
+            if (tmp.Length > 0 && double.TryParse(tmp.ToString(), NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.CurrentCulture, out parsed))
             {
-                this.Value.AsDouble = Convert.ToDouble(tmp.ToString(), CultureInfo.CurrentCulture);
+                this.Value.AsDouble = parsed;
             }
 
             // The text is always rewritten so the box shows the formatted value, not the raw
