@@ -175,16 +175,17 @@ namespace Solvonex.Tests
 			{
 				k.Value.AsDouble = 50;
 				Snap(k);
-				// DragToDestination: pressing alone changes nothing; turning 27 degrees clockwise
+				// IncrementalAngle: pressing alone changes nothing; turning 27 degrees clockwise
 				// adds 27 / 270 of the span, wherever the drag starts.
+				k.UIControl.MouseControlStyle = MouseControlStyleKnob.IncrementalAngle;
 				k.Mouse("down", KnobPoint(k, 20, 30));
 				Assert.Equal(50, k.Value.AsDouble, 6);
 				k.Mouse("move", KnobPoint(k, 30, 30));
 				k.Mouse("up", KnobPoint(k, 30, 30));
 				Assert.Equal(60, k.Value.AsDouble, 0);
 
-				// IncrementalAngle: the value follows the angle of the mouse.
-				k.UIControl.MouseControlStyle = MouseControlStyleKnob.IncrementalAngle;
+				// DragToDestination: the value follows the angle of the mouse.
+				k.UIControl.MouseControlStyle = MouseControlStyleKnob.DragToDestination;
 				k.Mouse("down", KnobPoint(k, 80, 30));
 				k.Mouse("up", KnobPoint(k, 80, 30));
 				Assert.Equal(80, k.Value.AsDouble, 0);

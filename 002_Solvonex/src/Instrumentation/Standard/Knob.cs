@@ -468,8 +468,8 @@ namespace Solvonex.Instrumentation.Standard
 			// Focus is taken so that later key presses reach this control.
 			bool ignore = Focus ();
 
-			// The reference angle is set before the move handler runs, so in drag mode the press
-			// alone sweeps zero degrees and leaves the value where it was.
+			// The reference angle is set before the move handler runs, so in incremental mode the
+			// press alone sweeps zero degrees and leaves the value where it was.
 			m_MouseDownAngle = Math2.PointToAngle ( m_CenterPoint, e.X, e.Y );
 			
 			InternalOnMouseMove ( e );
@@ -484,14 +484,14 @@ namespace Solvonex.Instrumentation.Standard
 			
 			switch ( UIControl.MouseControlStyle )
 			{
-				case MouseControlStyleKnob.IncrementalAngle:
+				case MouseControlStyleKnob.DragToDestination:
 				{
  					// The value follows the absolute angle of the mouse around the center.
  					Value.AsDouble = MouseToValue ( e );
 					break;
 				}
 				
-				case MouseControlStyleKnob.DragToDestination:
+				case MouseControlStyleKnob.IncrementalAngle:
 				{
 					double x = Math2.PointToAngle ( m_CenterPoint, e.X, e.Y );
 					// Angle swept since the last mouse event. The result is folded into about ±200
