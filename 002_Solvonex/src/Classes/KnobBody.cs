@@ -187,6 +187,7 @@ namespace Solvonex.Classes {
         p.Graphics.FillPath(PGBrush, PArea);
 
         PGBrush.Dispose();
+        PArea.Dispose();
       }
     }
 
@@ -212,6 +213,7 @@ namespace Solvonex.Classes {
       p.Graphics.FillPath(PGBrush, PArea);
 
       PGBrush.Dispose();
+      PArea.Dispose();
 
       // Example: Radius 20 and EdgeWidth 4 give an inner disc of radius 16, leaving a shaded ring
       // 4 px wide.
