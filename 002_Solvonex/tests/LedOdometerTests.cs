@@ -110,7 +110,7 @@ namespace Solvonex.Tests
 		/// <summary>
 		/// A LedSpiral with a ring of radius 30 to 45 has 31 segments round its full circle,
 		/// clockwise from nine o'clock; it lights those whose start the value passes, in the colour
-		/// of their section.
+		/// of their section, counting from the scale's Min.
 		/// </summary>
 		[Fact]
 		public void LedSpiralLightsTheSegmentsTheValueFills()
@@ -124,15 +124,16 @@ namespace Solvonex.Tests
 				Assert.Equal(30, spiral.InnerRadius);
 
 				double pitch = 100.0 / 186 * 6;
-				foreach (var c in new[] { new { Value = 0.0, Lit = 0 }, new { Value = 50.0, Lit = 16 }, new { Value = 150.0, Lit = 31 } })
+				foreach (var c in new[] { new { Min = 0.0, Value = 0.0, Lit = 0 }, new { Min = 0.0, Value = 50.0, Lit = 16 }, new { Min = 0.0, Value = 150.0, Lit = 31 }, new { Min = -50.0, Value = 0.0, Lit = 16 } })
 				{
+					spiral.ScaleRange.Min = c.Min;
 					spiral.Value.AsDouble = c.Value;
 					Bitmap b = Draw(spiral);
 					for (int x = 0; x < 31; x++)
 					{
 						double angle = (180 - 3.6 * (x * pitch + pitch / 4)) * Math.PI / 180;
 						Color pixel = b.GetPixel((int)Math.Round(46 + 37.5 * Math.Cos(angle)), (int)Math.Round(46 - 37.5 * Math.Sin(angle)));
-						Color on = (x * pitch >= 50) ? Color.Red : Color.Lime;
+						Color on = (c.Min + x * pitch >= 50) ? Color.Red : Color.Lime;
 						Color expected = (x < c.Lit) ? on : PaintArgs.ToOffColor(on);
 						Assert.True(Argb(expected) == Argb(pixel), string.Format("value {0}, segment {1}: {2}", c.Value, x, pixel));
 					}
@@ -161,7 +162,7 @@ namespace Solvonex.Tests
 			};
 			Func<Bitmap, Bitmap, bool> same = (x, y) => Enumerable.Range(0, 20 * 24).All(i => x.GetPixel(i % 20, i / 20) == y.GetPixel(i % 20, i / 20));
 
-			Bitmap[] a = cells(123.4), b = cells(432.1), rolling = cells(129.95);
+			Bitmap[] a = cells(123.4), b = cells(432.1), rolling = cells(129.95), negative = cells(-123.4);
 			// "01234" and "04321": equal digits draw alike, wherever they stand.
 			Assert.True(same(a[0], b[0]));
 			Assert.True(same(a[2], b[3]));
@@ -173,6 +174,8 @@ namespace Solvonex.Tests
 			// 1299.5 tenths: the 9s and the 2 above them are half way round, the 1 stands still.
 			Assert.True(same(rolling[1], a[1]));
 			Assert.False(same(rolling[2], a[2]));
+			// A negative value has no cell for its sign and shows its digits.
+			Assert.True(Enumerable.Range(0, 5).All(i => same(negative[i], a[i])));
 		}
 
 		/// <summary>

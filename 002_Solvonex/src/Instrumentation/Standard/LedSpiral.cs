@@ -284,7 +284,7 @@ namespace Solvonex.Instrumentation.Standard
 
             for (int x=0; x<count; x++)
             {
-                double valueStart=x*adjustedSpan;
+                double valueStart=ScaleRange.Min+x*adjustedSpan;
                 double valueEnd=valueStart+scaleRangeSpan;
 
                 double angleStart=((IScaleRangeAngular)ScaleRange).ValueToAngle(valueStart);

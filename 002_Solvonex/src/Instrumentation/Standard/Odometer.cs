@@ -364,7 +364,8 @@ namespace Solvonex.Instrumentation.Standard
             sf.Alignment = System.Drawing.StringAlignment.Center;
             sf.LineAlignment = System.Drawing.StringAlignment.Center;
 
-            double digitVal = Value.AsDouble * Math.Pow(10, Tenths.Count);
+            //the cells hold digits only, so a negative value shows its magnitude
+            double digitVal = Math.Abs(Value.AsDouble) * Math.Pow(10, Tenths.Count);
             string s = ((int)digitVal).ToString(System.Globalization.CultureInfo.CurrentCulture);
             while (s.Length < Digits.Count)
                 s = '0' + s;
