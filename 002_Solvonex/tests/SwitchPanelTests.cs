@@ -139,6 +139,12 @@ namespace Solvonex.Tests
 			s.Key(Keys.Up); s.Key(Keys.Home); s.Key(Keys.End); s.Key(Keys.PageDown); s.Key(Keys.Down);
 			s.Wheel(-120); s.Wheel(120);
 			Assert.Equal(new[] { 2, 3, 1, 2, 0, 3, 1, 0, 1 }, changes.ToArray());
+
+			// With one item left a drag stays on it.
+			s.Items.RemoveAt(3); s.Items.RemoveAt(2); s.Items.RemoveAt(1);
+			Snap(s, s.Border.Thickness);
+			s.Mouse("down", 10, 50); s.Mouse("move", 10, 10); s.Mouse("up", 10, 10);
+			Assert.Equal(0, s.Value.AsInteger);
 		}
 
 		[Fact]

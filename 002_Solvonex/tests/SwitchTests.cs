@@ -170,11 +170,12 @@ namespace Solvonex.Tests
 			Assert.True(t.Value.AsBoolean);
 			Snap(t);
 
-			// DragToDestination: a press on the lever (now at the bottom) dragged up past it.
+			// DragToDestination: a press on the lever (now at the bottom) dragged up past it; moving
+			// on there does not flip it back.
 			t.UIControl.MouseControlStyle = MouseControlStyleSwitchToggle.DragToDestination;
 			t.Mouse("down", 12, 8); t.Mouse("move", 12, 40);
 			Assert.True(t.Value.AsBoolean);
-			t.Mouse("down", 12, 40); t.Mouse("move", 12, 30); t.Mouse("move", 12, 10); t.Mouse("up", 12, 10);
+			t.Mouse("down", 12, 40); t.Mouse("move", 12, 30); t.Mouse("move", 12, 10); t.Mouse("move", 12, 12); t.Mouse("up", 12, 12);
 			Assert.False(t.Value.AsBoolean);
 			Assert.Equal(new[] { true, false, true, false }, changes.ToArray());
 		}

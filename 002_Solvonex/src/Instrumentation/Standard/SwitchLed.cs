@@ -351,7 +351,7 @@ namespace Solvonex.Instrumentation.Standard {
 			// Focus is taken on every left press, even outside the hit area, so the focus
 			// rectangle and space key follow the click.
 			Focus();
-			if (MomentaryStyle == SwitchMomentaryStyle.Value) {
+			if (IsMouseDown && MomentaryStyle == SwitchMomentaryStyle.Value) {
 				Value.AsBoolean = true;
 			}
 		}
@@ -497,7 +497,7 @@ namespace Solvonex.Instrumentation.Standard {
 				case AlignmentQuadSide.Left:
 					// The caption takes whatever space is left on the far side of the strip's
 					// inner edge, whichever side the strip is aligned to.
-					Result = RectangleF.FromLTRB(indicatorRectangle.Right, indicatorRectangle.Top, p.Right, p.Bottom);
+					Result = RectangleF.FromLTRB(indicatorRectangle.Right, p.Top, p.Right, p.Bottom);
 					break;
 				case AlignmentQuadSide.Top:
 					Result = RectangleF.FromLTRB(p.Left, indicatorRectangle.Bottom, p.Right, p.Bottom);

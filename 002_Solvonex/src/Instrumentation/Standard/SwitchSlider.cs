@@ -269,7 +269,7 @@ namespace Solvonex.Instrumentation.Standard
                 return Items.Count - 1;
             }
 
-            unit = m_ScaleHeight / (Items.Count - 1);
+            unit = Math.Max(1, m_ScaleHeight / (Items.Count - 1));
             // Adding half a unit rounds to the nearest position rather than the one below. With a
             // scale height of 90 and 4 items the unit is 30, so a click 20 pixels above the scale
             // bottom gives (20 + 15) / 30 = 1.
@@ -321,7 +321,7 @@ namespace Solvonex.Instrumentation.Standard
                     // full unit of travel in either direction. With a unit of 30, dragging up 65
                     // pixels from index 1 gives 1 + 65 / 30 = 3, and dragging down 20 pixels gives
                     // no change.
-                    index = m_MouseDownIndex + (m_MouseDownY - e.Y) / (m_ScaleHeight / (Items.Count - 1));
+                    index = m_MouseDownIndex + (m_MouseDownY - e.Y) / Math.Max(1, m_ScaleHeight / Math.Max(1, Items.Count - 1));
                     if (index < 0)
                     {
                         index = 0;

@@ -266,6 +266,7 @@ namespace Solvonex.Instrumentation.Standard
 				if (m_DragDestRect.Contains(e.X, e.Y) == true)
 				{
 					Value.AsBoolean = !Value.AsBoolean;
+					base.IsMouseDown = false;
 				}
 			}
 		} //InternalOnMouseMove
