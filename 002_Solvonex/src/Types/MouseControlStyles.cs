@@ -5,9 +5,9 @@ namespace Solvonex.Types
 	/// </summary>
 	public enum MouseControlStyleKnob
 	{
-		/// <summary>The value follows the mouse's drag relative to where it was pressed.</summary>
-		DragToDestination,
 		/// <summary>The value follows the absolute angle of the mouse around the centre.</summary>
+		DragToDestination,
+		/// <summary>The value turns by the angle the mouse is dragged through.</summary>
 		IncrementalAngle
 	}
 
