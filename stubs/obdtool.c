@@ -22,10 +22,11 @@
  * cruise, slow down), warm-up, switching O2 sensor, stored P0171 with a freeze frame, pending
  * P0300, distances and timers, readiness monitors that restart after a clear.
  *
- * Usage: obdtool [-d dir] [-n name] [-f fwid] [-p] [-e] [-v]
+ * Usage: obdtool [-d dir] [-n name] [-f fwid] [-c] [-p] [-e] [-v]
  *   -d dir   directory of the link (default: current directory)
  *   -n name  name of the link (default COM3)
  *   -f fwid  5-character firmware ID (default CS2.1, a CAN tool; e.g. OB4.2 for a non-CAN tool)
+ *   -c       more stored codes: P0171 and P0420 in the engine, P0700 in the transmission
  *   -p       print the pty path and the link path on stdout once the link exists
  *   -e       also exit when standard input reaches end of file (for tests)
  *   -v       log commands and replies on stderr
@@ -742,16 +743,17 @@ int main(int argc, char **argv)
 	struct sigaction sa;
 	char *pts;
 
-	while ((opt = getopt(argc, argv, "d:n:f:pev")) != -1) {
+	while ((opt = getopt(argc, argv, "d:n:f:cpev")) != -1) {
 		switch (opt) {
 		case 'd': dir = optarg; break;
 		case 'n': name = optarg; break;
 		case 'f': snprintf(fwid, sizeof fwid, "%s", optarg); break;
+		case 'c': ecus[0].stored[1] = 0x0420, ecus[0].nstored = 2, ecus[1].stored[0] = 0x0700, ecus[1].nstored = 1; break;
 		case 'p': print = 1; break;
 		case 'e': watch_stdin = 1; break;
 		case 'v': verbose = 1; break;
 		default:
-			fprintf(stderr, "usage: %s [-d dir] [-n name] [-f fwid] [-p] [-e] [-v]\n", argv[0]);
+			fprintf(stderr, "usage: %s [-d dir] [-n name] [-f fwid] [-c] [-p] [-e] [-v]\n", argv[0]);
 			return 2;
 		}
 	}

@@ -114,7 +114,7 @@ Partial Public Class frmOBDScanMain
                             ls1 = ls1 & OBDinput(textECU.Text)
                         End If
 
-                        n = OBDoutput("030A0A")
+                        OBDoutput("030A0A")
 
                         ls3 = ""
 
@@ -133,7 +133,8 @@ Partial Public Class frmOBDScanMain
                         Exit Sub
                     End If
 
-                    If Mid(ls3, 2, 2) <> "FF" Then
+                    ' A reply too short to hold a code, as after a timeout, is skipped like "FF".
+                    If Mid(ls3, 2, 2) <> "FF" AndAlso Len(ls3) >= 10 Then
 
                         ' A character below "0" (ASCII 48) at offset 10 is dropped by shifting the
                         ' next 12 characters left one place.
@@ -220,8 +221,8 @@ Partial Public Class frmOBDScanMain
 
         value_a = conv_hex(Mid(ls3, 2, 2))
 
-        ' Values 254 and 255 here skip decoding.
-        If value_a < 254 Then
+        ' Values 254 and 255 here, or a reply too short to hold a code, skip decoding.
+        If value_a < 254 AndAlso Len(ls3) >= 10 Then
 
             If Asc(Mid(ls3, 10, 1)) < 48 Then
                 Mid(ls3, 10, 12) = Mid(ls3, 11, 12)
@@ -381,10 +382,15 @@ Partial Public Class frmOBDScanMain
         reci2 = 0
         reci1 = 0
 
-        ' Leading characters are dropped one at a time until the reply starts with character 7.
+        ' Leading characters are dropped one at a time until the reply starts with character 7. A
+        ' reply with none is a timeout.
+        If ls2 = "" Then
+            textECU.Text = "==== Timeout waiting for Trouble Codes"
+            Exit Sub
+        End If
         If Asc(Mid(ls2, 1, 1)) <> 7 Then
             n = Asc(Mid(ls2, 1, 1))
-            ls2 = Mid(ls2, 2, 30)
+            ls2 = Mid(ls2, 2)
             Application.DoEvents()
             GoTo 100
         End If
@@ -402,7 +408,7 @@ Partial Public Class frmOBDScanMain
         For n = 1 To buffersize Step 10
 
             ' Each record is 10 bytes. A second byte of 232 (&HE8) marks a reply from ID 7E8, kept
-            ' in pcm_ar at the same offsets; all others go to tcs_ar.
+            ' in pcm_ar at the same offsets; all others go to tcs_ar, one after another.
             If databytes(n + 1) = 232 Then
                 'CSM data
                 For indx = 0 To 9
@@ -413,9 +419,10 @@ Partial Public Class frmOBDScanMain
             Else
                 'TCS
                 For indx = 0 To 9
-                    reci2 = reci2 + indx
+                    reci2 = reci1 + indx
                     tcs_ar(reci2) = databytes(n + indx)
                 Next indx
+                reci1 = reci1 + 10
 
             End If
 
@@ -544,9 +551,9 @@ Partial Public Class frmOBDScanMain
         ls1 = OBDinput(Me.textECU.Text)
 
 100:
-        If Asc(Mid(ls1, 1, 1)) <> 7 Then
+        If ls1 <> "" AndAlso Asc(Mid(ls1, 1, 1)) <> 7 Then
             n = Asc(Mid(ls1, 1, 1))
-            ls1 = Mid(ls1, 2, 30)
+            ls1 = Mid(ls1, 2)
             Application.DoEvents()
             GoTo 100
         End If
@@ -601,13 +608,14 @@ Partial Public Class frmOBDScanMain
 
         ls1 = OBDinput(Me.textECU.Text)
 
-        ' A reply that does not start with character 7 sends the whole request again from label
-        ' 200.
-        If Asc(Mid(ls1, 1, 1)) <> 7 Then
+        ' Leading characters are dropped one at a time until the reply starts with character 7, as
+        ' for the VIN.
+300:
+        If ls1 <> "" AndAlso Asc(Mid(ls1, 1, 1)) <> 7 Then
             n = Asc(Mid(ls1, 1, 1))
-            ls1 = Mid(ls1, 2, 30)
+            ls1 = Mid(ls1, 2)
             Application.DoEvents()
-            GoTo 200
+            GoTo 300
         End If
 
         For n = 1 To buffersize

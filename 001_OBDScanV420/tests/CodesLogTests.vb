@@ -42,6 +42,30 @@ Public Class CodesLogTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Two stored codes in the engine and one in the transmission (the stand-in's -c): the COM link
+    ''' lists both engine codes, the USB link the codes of each module.
+    ''' </summary>
+    <Fact>
+    Public Sub ReadCodesListsEveryStoredCodeOfEachModule()
+        Using rig As New FormRig("-c")
+            rig.Connect()
+            rig.Form.tabStart.SelectedTab = rig.Form.TabPage1
+            rig.Form.Mode3.PerformClick()
+            Dim codes As String = rig.Form.textECU.Text
+            Assert.Contains("Vehicle Reports  2 Stored Trouble Code(s)", codes)
+            Assert.Contains("TC1 -P0171" & vbCrLf & "P0171 System Too Lean (Bank 1)" & vbCrLf & "TC1 -P0420" & vbCrLf & "P0420 Catalyst System Efficiency Below Threshold (Bank 1)", codes)
+        End Using
+        Using rig As New FormRig("-c")
+            rig.Connect(True)
+            rig.Form.tabStart.SelectedTab = rig.Form.TabPage1
+            rig.Form.Mode3.PerformClick()
+            Dim lines As String() = rig.Form.textECU.Text.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal(New String() {"TC1 -P0171", "P0171 System Too Lean (Bank 1)", "TC1 -P0420", "P0420 Catalyst System Efficiency Below Threshold (Bank 1)",
+                                       "TC1 -P0700", "P0700 Transmission Control System Malfunction"}, lines)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub GraphLogPlotsCheckedPidsAndSavesTheLog()
         Using rig As New FormRig()
