@@ -472,9 +472,9 @@ repeat22:
             End If
             incount += 1
         Loop
-        ' When all 10 attempts are used, the CAN error flag is raised and the buffer comes back as
-        ' it is, with nothing copied into it.
-        If (incount = 10) Then
+        ' When all 10 attempts pass without 10 bytes, the CAN error flag is raised and the buffer
+        ' comes back as it is, with nothing copied into it.
+        If (ti < 10) Then
             bCAN_Error = True
             Get_Mode22 = buffer2
             Exit Function
@@ -495,9 +495,9 @@ repeat22:
         End If
         flag22 = False
         ' The reply must echo the requested PID in bytes 5 and 6. Otherwise the request is
-        ' repeated.
+        ' repeated, with the byte count cleared so that the loop sends it again.
         If ((buffer2(5) = PID_hi) AndAlso (buffer2(6) = PID_lo)) Then flag22 = True
-        If Not flag22 Then GoTo repeat22
+        If Not flag22 Then ti = 0 : GoTo repeat22
         ' Moves the four data bytes (7 to 10) down to indexes 0 to 3. The rest of the buffer still
         ' holds the raw frame.
         For i = 7 To 10
