@@ -391,6 +391,7 @@ Partial Public Class frmOBDScanMain
         If Asc(Mid(ls2, 1, 1)) <> 7 Then
             n = Asc(Mid(ls2, 1, 1))
             ls2 = Mid(ls2, 2)
+            buffersize = buffersize - 1
             Application.DoEvents()
             GoTo 100
         End If
@@ -554,6 +555,7 @@ Partial Public Class frmOBDScanMain
         If ls1 <> "" AndAlso Asc(Mid(ls1, 1, 1)) <> 7 Then
             n = Asc(Mid(ls1, 1, 1))
             ls1 = Mid(ls1, 2)
+            buffersize = buffersize - 1
             Application.DoEvents()
             GoTo 100
         End If
@@ -614,6 +616,7 @@ Partial Public Class frmOBDScanMain
         If ls1 <> "" AndAlso Asc(Mid(ls1, 1, 1)) <> 7 Then
             n = Asc(Mid(ls1, 1, 1))
             ls1 = Mid(ls1, 2)
+            buffersize = buffersize - 1
             Application.DoEvents()
             GoTo 300
         End If
