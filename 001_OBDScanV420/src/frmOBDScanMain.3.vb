@@ -35,7 +35,7 @@ Partial Public Class frmOBDScanMain
 
         'If an instance is already running
         If procs.Length > 1 Then
-            procs(0).Kill()
+            procs(If(procs(0).Id = Process.GetCurrentProcess.Id, 1, 0)).Kill()
         End If
 
 CHECK:
@@ -155,9 +155,9 @@ CHECK:
 
                 Exit Sub
             End If
-            ' Only firmware newer than 1.2 shows the VIN and calibration labels. CSng throws if
-            ' characters 3-5 are not numeric.
-            If CSng(Mid(scans, 3, 3)) > 1.2 Then
+            ' Only firmware newer than 1.2 shows the VIN and calibration labels. FWID is Val of
+            ' characters 3-5, 0 when they are not a number.
+            If CSng(FWID) > 1.2 Then
 
                 Label8.Visible = True
                 Label9.Visible = True
@@ -613,9 +613,9 @@ L1:
 
             Call get_trouble_codes(2)
             A1 = A1 - 64
-            ' When get_trouble_codes has just found no stored code, A1 is cleared, so none of the
-            ' lower bits in this byte get read or listed.
-            If bNOFreeze = True Then
+            ' In a freeze frame (mode 02), when get_trouble_codes has just found no stored code, A1
+            ' is cleared, so none of the lower bits in this byte get read or listed.
+            If bNOFreeze = True And strMode = "02" Then
                 A1 = 0
             End If
 
@@ -1108,16 +1108,15 @@ L1:
             Exit Sub
         End If
 
-        ' The stored code is the two hex bytes at characters 14-17. "0000" means nothing is
-        ' stored. For example, "01" and "71" display as P0171.
-        p_temp = Mid(scans, 14, 2) + Mid(scans, 16, 2)
+        ' The stored code is the two hex bytes at characters 12-15, 14-17 after a freeze frame's
+        ' frame number. "0000" means nothing is stored. For example, "01" and "71" display as P0171.
+        p_temp = Mid(scans, 12 + (intMode2_offset * 2), 2) + Mid(scans, 14 + (intMode2_offset * 2), 2)
 
 
         If p_temp = "0000" Then
 
-            ' This replaces the MIL and monitor text get_MIL has just written with the no-data
-            ' message.
-            textECU.Text = vbCrLf
+            ' The no-data message follows the MIL and monitor text get_MIL has just written.
+            textECU.Text = textECU.Text + vbCrLf
             textECU.Text = textECU.Text + vbCrLf + " No Freeze Frame Data Stored"
             textECU.Text = textECU.Text + vbCrLf
             bNOFreeze = True
@@ -1125,7 +1124,7 @@ L1:
         End If
 
 
-        textECU.Text = textECU.Text + vbCrLf + "Freeze Frame T.C. -" + "P" + Mid(scans, 14, 2) + Mid(scans, 16, 2)
+        textECU.Text = textECU.Text + vbCrLf + "Freeze Frame T.C. -" + "P" + p_temp
 
         textECU.Text = textECU.Text + vbCrLf
 

@@ -520,14 +520,14 @@ Partial Public Class frmOBDScanMain
             ' account in case the sensor determines that the fuel mixture ratio is too rich or too lean
             If Mid(AF_pid, 1, 1) = "2" Then
                 ' The first character of AF_pid chooses how lambda is applied here: "2" divides,
-                ' "3" multiplies and adds 0.01, and any other value leaves the figure unchanged.
-                lambda = get_O2_WR_lambda("01", AF_pid)
+                ' "3" divides and adds 0.01, and any other value leaves the figure unchanged.
+                lambda = get_O2_WR_lambda(strMode, AF_pid)
                 trip_Fuel_per_mile /= lambda
             End If
 
             If Mid(AF_pid, 1, 1) = "3" Then
-                lambda = get_O2_WR_lambda("01", AF_pid)
-                trip_Fuel_per_mile = trip_Fuel_per_mile * lambda + 0.01
+                lambda = get_O2_WR_lambda(strMode, AF_pid)
+                trip_Fuel_per_mile = trip_Fuel_per_mile / lambda + 0.01
             End If
 
             s = Str(trip_Fuel_per_mile)
@@ -540,12 +540,12 @@ Partial Public Class frmOBDScanMain
             ' see if there is a Wide Band Fuel Ratio installed and if so use
             ' that sensor value.
             If Mid(AF_pid, 1, 1) = "2" Then
-                lambda = get_O2_WR_lambda("01", AF_pid)
+                lambda = get_O2_WR_lambda(strMode, AF_pid)
                 trip_Fuel_per_mile *= lambda
             End If
 
             If Mid(AF_pid, 1, 1) = "3" Then
-                lambda = get_O2_WR_lambda("01", AF_pid)
+                lambda = get_O2_WR_lambda(strMode, AF_pid)
                 trip_Fuel_per_mile *= lambda
             End If
 
@@ -815,8 +815,8 @@ Partial Public Class frmOBDScanMain
         Dim strMSG, data As String
         Dim myMode As String
 
-        ' The same digit rule as the other requests, from a base of 9: offset 0 gives "09".
-        myMode = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        ' Two decimal digits from a base of 9: offset 0 gives "09", a freeze frame's offset 1 "10".
+        myMode = Format(9 + intMode2_offset, "00")
         strMSG = get_ecu_PID(strMode, "1F", myMode)
 
         data = Mid(strMSG, 12 + (intMode2_offset * 2), 2)

@@ -93,9 +93,9 @@ Partial Public Class frmOBDScanMain
         Dim a, b As Double
         Dim PID, temp As String
 
-        ' Str puts a leading space before a non-negative number, so Mid(...,2,1) takes its first
-        ' digit; this gives a two-digit count only while the sum is 0–9.
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        ' The count is two decimal digits: "09", or "10" with the frame-number byte of a freeze
+        ' frame (intMode2_offset = 1).
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "42", bcnt)
 
@@ -122,7 +122,7 @@ Partial Public Class frmOBDScanMain
         Dim a, b As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "43", bcnt)
 
@@ -148,7 +148,7 @@ Partial Public Class frmOBDScanMain
         Dim a, b As Double
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "44", bcnt)
 
@@ -174,7 +174,7 @@ Partial Public Class frmOBDScanMain
         Dim a As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "45", bcnt)
 
@@ -227,7 +227,7 @@ Partial Public Class frmOBDScanMain
         Dim a As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "47", bcnt)
 
@@ -247,7 +247,7 @@ Partial Public Class frmOBDScanMain
         Dim a As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "48", bcnt)
 
@@ -269,7 +269,7 @@ Partial Public Class frmOBDScanMain
         Dim a As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "49", bcnt)
 
@@ -291,7 +291,7 @@ Partial Public Class frmOBDScanMain
         Dim a As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "4A", bcnt)
 
@@ -312,7 +312,7 @@ Partial Public Class frmOBDScanMain
         Dim a As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "4B", bcnt)
 
@@ -334,7 +334,7 @@ Partial Public Class frmOBDScanMain
         Dim a As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "4C", bcnt)
 
@@ -356,7 +356,7 @@ Partial Public Class frmOBDScanMain
         Dim a, b As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "4D", bcnt)
 
@@ -382,7 +382,7 @@ Partial Public Class frmOBDScanMain
         Dim a, b As Single
         Dim PID, temp As String
 
-        bcnt = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+        bcnt = Format(9 + intMode2_offset, "00")
         strMode = "0" & Mid(Str(mode), 2, 1)
         PID = Me.get_ecu_PID(strMode, "4E", bcnt)
 
@@ -453,7 +453,7 @@ Review:
         End If
 
         ' if the ecu responses with no data , problem
-        get_ecu_PID = temp1.Substring(0, 2)
+        get_ecu_PID = Mid(temp1, 1, 2)
 
         '' line added to garuantee that we get the full length of data before continueing
         If (temp1.IndexOf("V") > 0) Then
@@ -461,9 +461,9 @@ Review:
             temp = get_scan_in(5)
             temp1 = temp1 & temp
             vpos = temp1.IndexOf("V")
-            ' Keeps the reply from its first "V", cut to 2*bcnt+1 characters; with bcnt "09" that
-            ' is 19, the same length HSCAN reads.
-            temp1 = temp1.Substring(vpos, (2 * cntr) + 1)
+            ' Keeps the reply from its first "V", at most 2*bcnt+1 characters (fewer when less has
+            ' come); with bcnt "09" that is 19, the same length HSCAN reads.
+            temp1 = Mid(temp1, vpos + 1, (2 * cntr) + 1)
         End If
 
         ' if timeout on ECU response
@@ -494,7 +494,7 @@ Review:
             End If
         Loop
 
-        If temp1.Length < 12 Then
+        If temp1.Length < 13 Then
             temp1 = "0000000000000000000000"
             Return temp1
         End If

@@ -249,9 +249,8 @@ Partial Public Class frmOBDScanMain
 		Dim strres As String
 		Dim strres1 As String
 		
-		' Str puts a leading space before a non-negative number, so Mid(...,2,1) takes its first
-		' digit. Offset 0 gives "09".
-		tempstr = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+		' Two decimal digits: offset 0 gives "09", a freeze frame's offset 1 gives "10".
+		tempstr = Format(9 + intMode2_offset, "00")
 		strres = get_ecu_PID(mode, PID, tempstr)
 		
 		' Each byte in the response is two hex characters, so a one-byte intMode2_offset moves
@@ -287,7 +286,7 @@ Partial Public Class frmOBDScanMain
 		Dim strres As String
 		Dim strres1 As String
 		
-		tempstr = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+		tempstr = Format(9 + intMode2_offset, "00")
 		strres = get_ecu_PID(mode, PID, tempstr)
 		
 		A = conv_hex(Mid(strres, 12 + (intMode2_offset * 2), 2))
@@ -311,7 +310,7 @@ Partial Public Class frmOBDScanMain
 		Dim res, CC As Double
 		Dim strres As String
 		
-		tempstr = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+		tempstr = Format(9 + intMode2_offset, "00")
 		strres = get_ecu_PID(mode, PID, tempstr)
 		
 		' Only bytes C and D (positions 16 and 18) are read; bytes A and B are skipped.
@@ -341,7 +340,7 @@ Partial Public Class frmOBDScanMain
 		Dim A, B, res As Double
 		Dim strres As String
 		
-		tempstr = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+		tempstr = Format(9 + intMode2_offset, "00")
 		strres = get_ecu_PID(mode, PID, tempstr)
 		
 		A = conv_hex(Mid(strres, 16 + (intMode2_offset * 2), 2))
@@ -395,7 +394,7 @@ Partial Public Class frmOBDScanMain
 		strMode = "01"
 		
 		Const scale As Double = 0.079
-		tempstr = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+		tempstr = Format(9 + intMode2_offset, "00")
 		strres = get_ecu_PID(strMode, "22", tempstr)
 		
 		A = conv_hex(Mid(strres, 12 + (intMode2_offset * 2), 2))
@@ -426,7 +425,7 @@ Partial Public Class frmOBDScanMain
 		
 		strMode = "01"
 		
-		tempstr = "0" & Mid(Str(9 + intMode2_offset), 2, 1)
+		tempstr = Format(9 + intMode2_offset, "00")
 		
 		strres = get_ecu_PID(strMode, "23", tempstr)
 		
@@ -473,7 +472,7 @@ Partial Public Class frmOBDScanMain
 	
 	Function get_O2S2_WR_V(ByRef mode As Integer) As String
 		OA0 = get_O2_WR_V("01", "25")
-		OA1 = Str(Int(OA0 / 255 * 100))
+		OA1 = Str(Int(OA0))
 		OA2 = "V"
 		OA3 = "O2S2 Sensor" & " ----------- "
 		get_O2S2_WR_V = OA1
@@ -490,7 +489,7 @@ Partial Public Class frmOBDScanMain
 	
 	Function get_O2S3_WR_V(ByRef mode As Integer) As String
 		OA0 = get_O2_WR_V("01", "26")
-		OA1 = Str(Int(OA0 / 255 * 100))
+		OA1 = Str(Int(OA0))
 		OA2 = "V"
 		OA3 = "O2S3 Sensor" & " ----------- "
 		get_O2S3_WR_V = OA1
@@ -507,7 +506,7 @@ Partial Public Class frmOBDScanMain
 	
 	Function get_O2S4_WR_V(ByRef mode As Integer) As String
 		OA0 = get_O2_WR_V("01", "27")
-		OA1 = Str(Int(OA0 / 255 * 100))
+		OA1 = Str(Int(OA0))
 		OA2 = "V"
 		OA3 = "O2S4 Sensor" & " ----------- "
 		get_O2S4_WR_V = OA1
@@ -524,7 +523,7 @@ Partial Public Class frmOBDScanMain
 	
 	Function get_O2S5_WR_V(ByRef mode As Integer) As String
 		OA0 = get_O2_WR_V("01", "28")
-		OA1 = Str(Int(OA0 / 255 * 100))
+		OA1 = Str(Int(OA0))
 		OA2 = "V"
 		OA3 = "O2S5 Sensor" & " ----------- "
 		get_O2S5_WR_V = OA1
@@ -541,7 +540,7 @@ Partial Public Class frmOBDScanMain
 	
 	Function get_O2S6_WR_V(ByRef mode As Integer) As String
 		OA0 = get_O2_WR_V("01", "29")
-		OA1 = Str(Int(OA0 / 255 * 100))
+		OA1 = Str(Int(OA0))
 		OA2 = "V"
 		OA3 = "O2S6 Sensor" & " ----------- "
 		get_O2S6_WR_V = OA1
@@ -558,7 +557,7 @@ Partial Public Class frmOBDScanMain
 	
 	Function get_O2S7_WR_V(ByRef mode As Integer) As String
 		OA0 = get_O2_WR_V("01", "2A")
-		OA1 = Str(Int(OA0 / 255 * 100))
+		OA1 = Str(Int(OA0))
 		OA2 = "V"
 		OA3 = "O2S7 Sensor" & " ----------- "
 		get_O2S7_WR_V = OA1
@@ -575,7 +574,7 @@ Partial Public Class frmOBDScanMain
 	
 	Function get_O2S8_WR_V(ByRef mode As Integer) As String
 		OA0 = get_O2_WR_V("01", "2B")
-		OA1 = Str(Int(OA0 / 255 * 100))
+		OA1 = Str(Int(OA0))
 		OA2 = "V"
 		OA3 = "O2S8 Sensor" & " ----------- "
 		get_O2S8_WR_V = OA1
@@ -622,8 +621,8 @@ Partial Public Class frmOBDScanMain
 		A = conv_hex(Mid(strres, 12 + (intMode2_offset * 2), 2))
 		
 		OA0 = A 'x then multi by 255 then *100
-		' Uses the same 0..255 to 0..100 % scaling as the commanded EGR reading.
-		OA1 = Format(((A / 255) * 100).ToString(" #00"), "")
+		' Signed around 128 as the fuel trims are: 128 gives 0 %, 0 gives -100 %.
+		OA1 = Format(((A / 128.0F) * 100.0F) - 100, "00.0")
 		OA2 = "%"
 		OA3 = "EGR Error" & " ------------- "
 		

@@ -62,6 +62,19 @@ Public Class ConnectScanTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A CAN tool whose firmware ID has no plain version number after "CS" still connects by USB.
+    ''' </summary>
+    <Fact>
+    Public Sub UsbConnectWithAnOddFirmwareVersionCompletes()
+        Using rig As New FormRig("-f CS2.b")
+            Dim f As frmOBDScanMain = rig.Form
+            rig.Connect(True)
+            Assert.Equal("F/W: CS2.b", f.Label7.Text)
+            Assert.True(f.TabPage1.Enabled And f.Mode1.Enabled)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BaudMenuSetsTheBaudBoxAndTheOpenPort()
         Using rig As New FormRig()
@@ -130,6 +143,30 @@ Public Class ConnectScanTests
             Assert.Contains("# of O2 Sensors --------  2", f.textECU.Text)
             Assert.True(f.TabPage2.Enabled And f.Button2.Enabled)
             Assert.Equal(33, f.ddb1.Items.Count)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An ECU that lists PID 02 (the freeze frame's code) while no frame is stored: the scan still
+    ''' reads the PIDs after it and keeps the MIL text. The stand-in's engine lists no PID 02 in
+    ''' mode 01, so its first bitmap byte is decoded here with PIDs 01, 02 and 04 set; its short
+    ''' no-answer reply to PID 02 reads as no code.
+    ''' </summary>
+    <Fact>
+    Public Sub ScanWithNoFreezeFrameStoredReadsThePidsAfterPid02()
+        Using rig As New FormRig()
+            Dim f As frmOBDScanMain = rig.Form
+            rig.Connect()
+            f.tabStart.SelectedTab = f.TabPage1
+            f.Mode4.PerformClick()
+            Scan(f)
+            f.List1.Items.Clear()
+            Dim count As Integer = 0
+            f.findPID1(&HD0, count)
+            Assert.StartsWith("MIL is OFF", f.textECU.Text)
+            Assert.Contains("No Freeze Frame Data Stored", f.textECU.Text)
+            Assert.Equal(1, count)
+            Assert.StartsWith("Calculated Load", f.List1.Items(0).ToString())
         End Using
     End Sub
 
