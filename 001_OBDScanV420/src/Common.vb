@@ -202,8 +202,8 @@ err_trap:
     End Function
 
     ''' <summary>
-    ''' Loops with no time limit until a read starts with "S". Otherwise only a runtime error ends
-    ''' it, which also clears bFlag1.
+    ''' Loops with no time limit until a read holds "S". Otherwise only a runtime error ends it,
+    ''' which also clears bFlag1.
     ''' </summary>
     Public Sub wait_sync_USB(ByVal message As String)
         'sync on FTDI_USB (copy of wait_sync_adapt)
@@ -215,8 +215,8 @@ err_trap:
                 Dim in_st As String = READ_OBD_BUFFER(message)
                 Dim ii As Integer
                 For ii = 1 To bret
-                    ' Only a read whose first character is S counts as sync.
-                    If in_st.StartsWith("S") Then
+                    ' An S anywhere in the read counts as sync.
+                    If in_st.Contains("S") Then
                         Flag = True
                         ii = bret
                     End If
@@ -241,8 +241,8 @@ err_trap:
     End Sub
 
     ''' <summary>
-    ''' Unlike the USB version, an S anywhere in the read ends the wait. Without one it runs until
-    ''' bQuit is set elsewhere. An exception during a read restarts the wait.
+    ''' An S anywhere in the read ends the wait. Without one it runs until bQuit is set elsewhere.
+    ''' An exception during a read (a closed or removed port) sets bQuit and ends the wait.
     ''' </summary>
     Public Sub wait_sync_232()
         ' This sub watches the com port to see
@@ -252,8 +252,7 @@ err_trap:
 
         Do
             bytes_input = 50
-            ' bQuit is reset on every pass, so a quit request made before this call, or during a
-            ' pass that then throws, is discarded.
+            ' bQuit is reset here, so a quit request made before this call is discarded.
             bQuit = False
             Try
                 Do Until bQuit = True
@@ -270,7 +269,7 @@ err_trap:
                 Loop
             Catch ex As Exception
                 Application.DoEvents()
-                Continue Do
+                bQuit = True
             End Try
             Exit Do
         Loop
@@ -279,8 +278,8 @@ err_trap:
 
     ''' <summary>
     ''' The serial path waits until at least cnt bytes arrive or 0.25 timer units pass, then returns
-    ''' whatever is buffered, which may be fewer. The USB path needs more than cnt bytes and has no
-    ''' time limit; only bQuit ends it.
+    ''' whatever is buffered, which may be fewer. The USB path waits for cnt bytes with no time
+    ''' limit; only bQuit ends it.
     ''' </summary>
     Public Function get_scan_in(ByVal cnt As Integer) As String
         ' read data from the interfaces while buffer is full
@@ -297,7 +296,7 @@ err_trap:
             strINPUT = COM.read_serial
         Else
             Do Until bQuit = True
-                If OBDinbuffercount(strMess) > cnt Then
+                If OBDinbuffercount(strMess) >= cnt Then
                     msg_est = OBDinput(strMess)
                     Exit Do
                 End If
