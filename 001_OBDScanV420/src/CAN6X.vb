@@ -54,7 +54,7 @@ Public Class CAN6X
         J1979(31) = "Time Since Engine Start,Read,0,0X1F,31,time16,2"
         J1979(33) = "Distance Travelled With MIL,Read,0,0x21,33,distance16,2"
         J1979(34) = "Fuel Rail Pressure relative,Read,0,0x22,34,pressure2,2"
-        J1979(35) = "Fuel Rail Pressure,Read,0,0x23,35,pressure2,2"
+        J1979(35) = "Fuel Rail Pressure,Read,0,0x23,35,pressure10,2"
         J1979(36) = "Bank 1 – Sensor 1 (wide range O2S),Read,0,0x24,36,lambda,4"
         J1979(37) = "Bank 1 – Sensor 2 (wide range O2S),read,0,0x25,37,lambda,4"
         J1979(38) = "Bank 1 – Sensor 3 (wide range O2S),read,0,0x26,38,lambda,4"
@@ -114,9 +114,7 @@ Public Class CAN6X
         OBDconv(11) = "sec,time16,0,1,1,###000"
         OBDconv(12) = "km,distance16,0,1,1,#####0"
         OBDconv(13) = "kPa,pressure2,0,0.079,1,###0.0##"
-        ' find_converter stops at the first name match, so this second pressure3 entry is never
-        ' returned.
-        OBDconv(14) = "kPa,pressure3,0,10,1,###0.0##"
+        OBDconv(14) = "kPa,pressure10,0,10,1,###0.0##"
         OBDconv(15) = "lambda,lambda,0,0.0000305,1,0.00##"
         OBDconv(16) = "warmup,warmups,0,1,1,###0"
         OBDconv(17) = "Pa,special1,32767,1,4,###.##"
@@ -189,11 +187,7 @@ Public Class CAN6X
         Dim str_arr() As String
 
         If Serial Then
-            ' The port is opened only to discard pending input and is closed again when the Using
-            ' block ends.
-            Using port As System.IO.Ports.SerialPort = My.Computer.Ports.OpenSerialPort(portName)
-                port.DiscardInBuffer()
-            End Using
+            COMX.DiscardInBuffer()
         End If
         stime = otiming.CurrentTime
         If Serial Then
@@ -231,12 +225,12 @@ Public Class CAN6X
             conv_div = CDbl(str_arr(4))
             conv_offset = CDbl(str_arr(2))
             ' Only where the offset exceeds 1, which in OBDconv means special1, raw values above
-            ' 32767 become negative. special1 raw 32768 becomes -32768, giving -32768
-            ' / 4 + 32767 = 24575 Pa.
+            ' 32767 become negative. That offset only marks the value as signed and is not added:
+            ' special1 raw 32768 becomes -32768, giving -32768 / 4 = -8192 Pa.
             If conv_offset > 1 AndAlso pid_val > 32767 Then
                 pid_val = pid_val - 65536
             End If
-            pid_value = pid_val * conv_mult / conv_div + conv_offset
+            pid_value = pid_val * conv_mult / conv_div + If(conv_offset > 1, 0, conv_offset)
             Select Case i
                 Case 1
                     ' Format "N" follows the current culture and the unit is appended with no
@@ -313,9 +307,9 @@ Public Class CAN6X
         Dim y As Integer
 
         While conv_hex(buf.Substring(0, 2)) <> &H7 ' strip off any leading bytes after the start of a frame
-            ' Each pass drops one character from the front and one from the end; without a pair
-            ' that conv_hex reads as 7 the string shrinks until Substring throws.
-            buf = buf.Substring(1, buf.Length - 2)
+            ' Each pass drops one character from the front; without a pair that conv_hex reads as
+            ' 7 the string shrinks until Substring throws.
+            buf = buf.Substring(1)
         End While
 
         t_string = ""

@@ -132,7 +132,7 @@ Public Class MultiPIDrd
         J1979(7) = "Long Term Fuel Trim - Bank 1,read,0,0x07,07,percentFT,1"
         J1979(8) = "Short Term Fuel Trim - Bank 2,read,0,0x08,08,percentFT,1"
         J1979(9) = "Long Term Fuel Trim – Bank 2,read,0,0x09,09,percentFT,1"
-        J1979(10) = "Fuel Rail Pressure (gauge),read,0,0x0A,10,pressureFT,1"
+        J1979(10) = "Fuel Rail Pressure (gauge),read,0,0x0A,10,pressure3,1"
         J1979(11) = "Intake Manifold Absolute Pressure,read,0,0x0B,11,pressure1,1"
         J1979(12) = "Engine RPM,read,0,0x0C,12,RPM,2"
         J1979(13) = "Vehicle Speed Sensor,read,0,0x0D,13,speed,1"
@@ -149,14 +149,14 @@ Public Class MultiPIDrd
         J1979(24) = "Bank 2 – Sensor 1,read,0,0x18,24,O2volts,1"
         J1979(25) = "Bank 2 – Sensor 2,read,0,0x19,25,O2volts,1"
         J1979(26) = "Bank 2 – Sensor 3,read,0,0X1A,26,O2volts,1"
-        J1979(27) = "Bank 2 – Sensor 4,read,0,0X1B,27,O2volts,`"
+        J1979(27) = "Bank 2 – Sensor 4,read,0,0X1B,27,O2volts,1"
         J1979(28) = "OBD requirements,read,0,0X1C,28,1"
         J1979(29) = "Location of oxygen sensors,Read,0,0X1D,29,1"
         J1979(30) = "Auxiliary Input Status,Read,0,0X1E,30,1"
         J1979(31) = "Time Since Engine Start,Read,0,0X1F,31,time16,2"
         J1979(33) = "Distance Travelled With MIL,Read,0,0x21,33,distance16,2"
         J1979(34) = "Fuel Rail Pressure relative,Read,0,0x22,34,pressure2,2"
-        J1979(35) = "Fuel Rail Pressure,Read,0,0x23,35,pressure2,2"
+        J1979(35) = "Fuel Rail Pressure,Read,0,0x23,35,pressure10,2"
         J1979(36) = "Bank 1 – Sensor 1 (wide range O2S),Read,0,0x24,36,lambda,4"
         J1979(37) = "Bank 1 – Sensor 2 (wide range O2S),read,0,0x25,37,lambda,4"
         J1979(38) = "Bank 1 – Sensor 3 (wide range O2S),read,0,0x26,38,lambda,4"
@@ -224,7 +224,7 @@ Public Class MultiPIDrd
         OBDconv(11) = "sec,time16,0,1,1,###000"
         OBDconv(12) = "km,distance16,0,1,1,#####0"
         OBDconv(13) = "kPa,pressure2,0,0.079,1,###0.0##"
-        OBDconv(14) = "kPa,pressure3,0,10,1,###0.0##"
+        OBDconv(14) = "kPa,pressure10,0,10,1,###0.0##"
         OBDconv(15) = "lambda,lambda,0,0.0000305,1,0.00##"
         OBDconv(16) = "warmup,warmups,0,1,1,###0"
         OBDconv(17) = "Pa,special1,32767,1,4,###.##"
@@ -238,7 +238,7 @@ Public Class MultiPIDrd
 
     ''' <summary>
     ''' Sends one mode 01 request per PID in PIDarray(1 to number) and blocks in put_pid until each
-    ''' reply matches. Index 0 of PIDarray is never read.
+    ''' reply matches or 1 second passes. Index 0 of PIDarray is never read.
     ''' </summary>
     Function ReadMulti(ByVal number As Integer) As Boolean
 
@@ -325,8 +325,9 @@ Public Class MultiPIDrd
             Dim conv_val As Double
             ' Scaled value = raw * field 3 / field 4 + field 2 of the converter row, so field 4
             ' acts as a divisor. For example, RPM raw 0x1AF8 = 6904 gives 6904 * 1 / 4 + 0 = 1726,
-            ' and tempC raw 123 gives 123 * 1 / 1 - 40 = 83.
-            conv_val = OBDraw * slope / soffset + temp1
+            ' and tempC raw 123 gives 123 * 1 / 1 - 40 = 83. A field 2 above 1 only marks a signed
+            ' value and is not added: special1 raw 0xFFFC gives -4 / 4 = -1 Pa.
+            conv_val = OBDraw * slope / soffset + If(temp1 > 1.0, 0, temp1)
             ' Only slots 1 to number are written, so PV slots above number keep the text from an
             ' earlier call.
             Select Case j
@@ -374,8 +375,7 @@ Public Class MultiPIDrd
         Static conv_line As String
         For j = 1 To 23
             Temp_Str = OBDconv(j).Split(",")
-            ' The match is exact and case-sensitive and the first match wins, so pressure3 always
-            ' resolves to OBDconv(4) and never to OBDconv(14).
+            ' The match is exact and case-sensitive and the first match wins.
             If conv = Temp_Str(1) Then
                 conv_line = OBDconv(j)
                 Exit For
@@ -439,8 +439,13 @@ Public Class MultiPIDrd
         Dim counter As Integer
         Dim sOBDsend As String
         Dim sync_msg As String
+        Dim stime As Double
         sync_msg = ""
+        stime = otiming.CurrentTime
 restart:
+        ' After 1 second with no matching reply (a PID the vehicle does not answer) a zero reply
+        ' is returned, as get_ecu_PID does, so the value reads as zero.
+        If otiming.CurrentTime > stime + 1 Then Return "V000000000000000000"
         counter = 0
         wait_sync(sync_msg)
         temp = pid
@@ -460,7 +465,7 @@ restart:
         ' Characters before the first "V" are stripped one at a time. After three stripped
         ' characters the whole request is sent again.
         While Mid(response, 1, 1) <> "V"
-            response = response.Substring(1, response.Length - 1)
+            response = Mid(response, 2)
             counter = counter + 1
 
             If counter = 3 Then
@@ -468,9 +473,8 @@ restart:
             End If
         End While
         ' A reply whose echoed PID differs from the one sent is discarded and the request is
-        ' resent. Neither retry has a limit, so the call returns only once a matching reply
-        ' arrives.
-        rcode = response.Substring(9, 2)
+        ' resent, until the second above runs out.
+        rcode = Mid(response, 10, 2)
         If rcode <> OA1 Then
             GoTo restart
         End If

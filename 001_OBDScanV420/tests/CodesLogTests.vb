@@ -161,6 +161,25 @@ Public Class CodesLogTests
     End Sub
 
     ''' <summary>
+    ''' The non-CAN read of PIDs the vehicle does not answer (fuel pressure 0A, O2 sensor 1B, evap
+    ''' pressure 32): each request gives up after a second and reads as zero in its unit.
+    ''' </summary>
+    <Fact>
+    Public Sub LogX6OnOtherToolReadsUnansweredPidsAsZero()
+        Using rig As New ToolRig("-f OB4.2")
+            rig.OpenSerial()
+            Dim multi As New MultiPIDrd
+            multi.PIDarray(1) = &HA
+            multi.PIDarray(2) = &H1B
+            multi.PIDarray(3) = &H32
+            multi.ReadMulti(3)
+            Assert.Equal((0.0).ToString("N") & "kPa", multi.PV1)
+            Assert.Equal((0.0).ToString("N") & "V", multi.PV2)
+            Assert.Equal((0.0).ToString("N") & "Pa", multi.PV3)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Logging starts once the trigger condition holds: trigger 1 alone (RPM of 12,000 never
     ''' reached) logs nothing; OR with trigger 2 (RPM of 1) logs; AND with it again logs nothing.
     ''' </summary>
