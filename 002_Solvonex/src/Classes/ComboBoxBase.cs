@@ -8,10 +8,7 @@ namespace Solvonex.Classes {
   using System.Drawing.Design;
   using System.Drawing;
 
-  using Solvonex.Interfaces;
-  using Solvonex.Core;
   using Solvonex.Types;
-  using Solvonex.Drawing;
   using Solvonex.Design;
 
   /// <summary>

@@ -2,7 +2,6 @@ namespace Solvonex.Classes {
   using System.ComponentModel;
   using Solvonex.Types;
   using Solvonex.Design;
-  using Solvonex.Drawing;
 
   /// <summary>
   /// Sealed appearance settings for a switch indicator lamp. Each property is recorded as a default

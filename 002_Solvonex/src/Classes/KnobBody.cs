@@ -2,8 +2,6 @@ namespace Solvonex.Classes {
   using System.ComponentModel;
   using System.Drawing;
   using System.Drawing.Drawing2D;
-  using Solvonex.Drawing;
-  using Solvonex.Interfaces;
   using Solvonex.Types;
   using Solvonex.Design;
 

@@ -3,9 +3,6 @@ namespace Solvonex.Classes {
   using System;
   using System.ComponentModel;
   using System.Windows.Forms;
-  using Solvonex.Interfaces;
-  using Solvonex.Core;
-  using Solvonex.Drawing;
   using Solvonex.Design;
   using Solvonex.Types;
 

@@ -3,12 +3,9 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using Solvonex.Classes;
-using Solvonex.Classes.FileHandling;
 using Solvonex.Design;
 using Solvonex.Design.Plugin;
 using Solvonex.Design.Plugin.EditorControls;
-using Solvonex.Drawing;
-using Solvonex.Drawing.Text;
 using Solvonex.Instrumentation.Standard;
 
 namespace Solvonex.Design

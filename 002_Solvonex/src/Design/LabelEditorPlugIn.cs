@@ -2,7 +2,6 @@ using System.Drawing;
 using System.ComponentModel;
 using Solvonex.Classes;
 using Solvonex.Design.Plugin;
-using Solvonex.Design.Plugin.Controls;
 using Solvonex.Design.Plugin.EditorControls;
 using Solvonex.Instrumentation.Standard;
 

@@ -5,8 +5,6 @@ namespace Solvonex.Design
 	using System.Windows.Forms;
 
 	using Solvonex;
-	using Solvonex.Core;
-	using Solvonex.Core.PlugIns;
   using Solvonex.Classes;
 
 	[DesignerCategory("code")]

@@ -1,7 +1,5 @@
 namespace Solvonex.Design
 {
-  using Solvonex.Core;
-  using Solvonex.Core.PlugIns;
 
   partial class PointerGaugeAngularEditorPlugIn
   {

@@ -3,8 +3,6 @@ namespace Solvonex.Design
     using System.ComponentModel;
     using System.Windows.Forms;
 
-    using Solvonex.Core;
-    using Solvonex.Core.PlugIns;
 
     [DesignerCategory("Form")]
     [ToolboxItem(false)]

@@ -1,5 +1,4 @@
 using Solvonex.Classes;
-using Solvonex.Design.Controls;
 using Solvonex.Design.Plugin;
 using Solvonex.Design.Plugin.EditorControls;
 using Solvonex.Instrumentation;

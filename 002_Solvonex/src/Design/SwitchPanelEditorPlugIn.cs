@@ -2,8 +2,6 @@ using System.Windows.Forms;
 using System.Drawing;
 using System.ComponentModel;
 using Solvonex.Design.Plugin;
-using Solvonex.Design.Plugin.PointerEditor;
-using Solvonex.Design.Plugin.BorderControlEditor;
 using Solvonex.Instrumentation.Standard;
 
 

@@ -4,8 +4,6 @@ using System.ComponentModel;
 using System.Windows.Forms;
 
 using Solvonex.Classes;
-using Solvonex.Classes.Design;
-using Solvonex.Classes.Props;
 using Solvonex.Design.Plugin;
 using Solvonex.Design.Plugin.EditorControls;
 

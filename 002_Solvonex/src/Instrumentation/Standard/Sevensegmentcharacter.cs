@@ -5,11 +5,9 @@ using System.ComponentModel.Design;
 using Microsoft.Win32;
 using Solvonex;
 using Solvonex.Classes;
-using Solvonex.Constants;
 using Solvonex.Delegates;
 using Solvonex.Design;
 using Solvonex.Types;
-using Solvonex.Util;
 
 namespace Solvonex.Instrumentation.Standard
 {

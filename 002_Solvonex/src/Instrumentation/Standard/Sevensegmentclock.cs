@@ -8,11 +8,9 @@ using Microsoft.Win32;
 using System.Resources;
 using Solvonex; 
 using Solvonex.Classes;
-using Solvonex.Constants;
 using Solvonex.Delegates; 
 using Solvonex.Design;
 using Solvonex.Types;
-using Solvonex.Util;
 
 namespace Solvonex.Instrumentation.Standard
 {

@@ -13,7 +13,6 @@ using Solvonex.Delegates;
 using Solvonex.Types;
 using Solvonex.Design;
 
-using Solvonex.Palette;
 using Solvonex.Licensing;
 
 namespace Solvonex.Instrumentation.Standard

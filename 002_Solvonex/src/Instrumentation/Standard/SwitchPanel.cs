@@ -12,7 +12,6 @@ namespace Solvonex.Instrumentation.Standard
 	using System.Diagnostics;
 	using ToolboxBitmaps = Solvonex.Instrumentation.ToolboxBitmaps;
 	using Solvonex.Classes;
-	using Solvonex.Interfaces;
 	using Solvonex.Delegates;
 	using Solvonex.Design;
 	using Solvonex.Types;
