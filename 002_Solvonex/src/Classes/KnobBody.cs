@@ -215,10 +215,8 @@ namespace Solvonex.Classes {
 
       // Example: Radius 20 and EdgeWidth 4 give an inner disc of radius 16, leaving a shaded ring
       // 4 px wide.
-      int LargeRadius = Radius, SmallRadius = LargeRadius - EdgeWidth;
-      float CornerX = centerPoint.X - SmallRadius, CornerY = centerPoint.Y - SmallRadius;
-      float WidthAndHeight = SmallRadius * 2, WidthAndHeight2 = SmallRadius * 2;
-      R = new RectangleF(CornerX, CornerY, WidthAndHeight, WidthAndHeight2);
+      int SmallRadius = Radius - EdgeWidth;
+      R = new RectangleF(centerPoint.X - SmallRadius, centerPoint.Y - SmallRadius, SmallRadius * 2, SmallRadius * 2);
 
       p.Graphics.FillEllipse(p.Brush(Color), R);
     }
