@@ -48,8 +48,8 @@ namespace Solvonex.Classes {
     void IPointerGaugeAngular.Draw(PaintArgs p, IScaleDisplayAngular display, IScaleRangeAngular range) {
       if(!Visible)
         return;
-      double Angle = range.ValueToAngle(display.ValueClamped(Value.AsDouble)) * Math.PI / 180;
-      PointF Direction = new PointF((float)Math.Cos(Angle), -(float)Math.Sin(Angle));
+      double Radians = range.ValueToAngle(display.ValueClamped(Value.AsDouble)) * Math.PI / 180;
+      PointF Direction = new PointF((float)Math.Cos(Radians), -(float)Math.Sin(Radians));
       Point C = display.CenterPoint;
       float Length = display.Radius - Margin;
       PointF Tip = new PointF(C.X + Direction.X * Length, C.Y + Direction.Y * Length);
