@@ -72,7 +72,7 @@ namespace Solvonex.Design
 			((System.ComponentModel.ISupportInitialize)(this.WidthNumericUpDown)).BeginInit();
 			((System.ComponentModel.ISupportInitialize)(this.LengthNumericUpDown)).BeginInit();
 			this.SuspendLayout();
-			((Solvonex.Classes.ControlBase)(label1)).LoadingBegin();
+			label1.LoadingBegin();
 			// 
 			// label1
 			// 
@@ -81,13 +81,12 @@ namespace Solvonex.Design
 			label1.Name = "label1";
 			label1.Size = new System.Drawing.Size(32, 18);
 			label1.Text = "Width";
-			((Solvonex.Classes.ControlBase)(label1)).LoadingEnd();
+			label1.LoadingEnd();
 			// 
 			// WidthNumericUpDown
 			// 
 			WidthNumericUpDown.Location = new System.Drawing.Point(64, 48);
-			System.Int32 tempVar = 1000;
-			WidthNumericUpDown.Maximum = new decimal(new int[] { tempVar,0,0,0});
+			WidthNumericUpDown.Maximum = new decimal(new int[] { 1000,0,0,0});
 			WidthNumericUpDown.Name = "WidthNumericUpDown";
 			WidthNumericUpDown.PropertyName = "Width";
 			WidthNumericUpDown.Size = new System.Drawing.Size(48, 20);
@@ -97,14 +96,13 @@ namespace Solvonex.Design
 			// LengthNumericUpDown
 			// 
 			this.LengthNumericUpDown.Location = new System.Drawing.Point(64, 72);
-			System.Int32 tempVar1 = 1000;
-			this.LengthNumericUpDown.Maximum = new decimal(new int[] { tempVar1,0,0,0});
+			this.LengthNumericUpDown.Maximum = new decimal(new int[] { 1000,0,0,0});
 			this.LengthNumericUpDown.Name = "LengthNumericUpDown";
 			this.LengthNumericUpDown.PropertyName = "Length";
 			this.LengthNumericUpDown.Size = new System.Drawing.Size(48, 20);
 			this.LengthNumericUpDown.TabIndex = 2;
 			this.LengthNumericUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right;
-			((Solvonex.Classes.ControlBase)(label2)).LoadingBegin();
+			label2.LoadingBegin();
 			// 
 			// label2
 			// 
@@ -113,8 +111,8 @@ namespace Solvonex.Design
 			label2.Name = "label2";
 			label2.Size = new System.Drawing.Size(37, 18);
 			label2.Text = "Length";
-			((Solvonex.Classes.ControlBase)(label2)).LoadingEnd();
-			((Solvonex.Classes.ControlBase)(label3)).LoadingBegin();
+			label2.LoadingEnd();
+			label3.LoadingBegin();
 			// 
 			// label3
 			// 
@@ -123,7 +121,7 @@ namespace Solvonex.Design
 			label3.Name = "label3";
 			label3.Size = new System.Drawing.Size(28, 18);
 			label3.Text = "Style";
-			((Solvonex.Classes.ControlBase)(label3)).LoadingEnd();
+			label3.LoadingEnd();
 			// 
 			// StyleComboBox
 			// 
@@ -134,7 +132,7 @@ namespace Solvonex.Design
 			this.StyleComboBox.PropertyName = "Style";
 			this.StyleComboBox.Size = new System.Drawing.Size(144, 21);
 			this.StyleComboBox.TabIndex = 0;
-			((Solvonex.Classes.ControlBase)(this.label4)).LoadingBegin();
+			this.label4.LoadingBegin();
 			// 
 			// label4
 			// 
@@ -143,7 +141,7 @@ namespace Solvonex.Design
 			this.label4.Name = "label4";
 			this.label4.Size = new System.Drawing.Size(30, 18);
 			this.label4.Text = "Color";
-			((Solvonex.Classes.ControlBase)(this.label4)).LoadingEnd();
+			this.label4.LoadingEnd();
 			// 
 			// ColorPicker
 			// 
@@ -163,8 +161,7 @@ namespace Solvonex.Design
 			this.Controls.Add(this.ColorPicker);
 			this.Controls.Add(this.LengthNumericUpDown);
 			this.Name = "PointerSwitchRotaryEditorPlugIn";
-			System.Drawing.Size tempVar2 = new System.Drawing.Size(592,288);
-			this.Size = tempVar2;
+			this.Size = new System.Drawing.Size(592,288);
 			this.Title = "Pointer Editor";
 			((System.ComponentModel.ISupportInitialize)(this.WidthNumericUpDown)).EndInit();
 			((System.ComponentModel.ISupportInitialize)(this.LengthNumericUpDown)).EndInit();

@@ -54,7 +54,7 @@ namespace Solvonex.Design
 			HeightNumericUpDown = new Solvonex.Design.Plugin.EditorControls.NumericUpDown();
 			((System.ComponentModel.ISupportInitialize)(this.HeightNumericUpDown)).BeginInit();
 			this.SuspendLayout();
-			((Solvonex.Classes.ControlBase)(label1)).LoadingBegin();
+			label1.LoadingBegin();
 			// 
 			// label1
 			// 
@@ -63,13 +63,12 @@ namespace Solvonex.Design
 			label1.Name = "label1";
 			label1.Size = new System.Drawing.Size(35, 18);
 			label1.Text = "Height";
-			((Solvonex.Classes.ControlBase)(label1)).LoadingEnd();
+			label1.LoadingEnd();
 			// 
 			// HeightNumericUpDown
 			// 
 			HeightNumericUpDown.Location = new System.Drawing.Point(104, 32);
-			System.Int32 tempVar = 1000;
-			HeightNumericUpDown.Maximum = new decimal(new int[] { tempVar,0,0,0});
+			HeightNumericUpDown.Maximum = new decimal(new int[] { 1000,0,0,0});
 			HeightNumericUpDown.Name = "HeightNumericUpDown";
 			HeightNumericUpDown.PropertyName = "Height";
 			HeightNumericUpDown.Size = new System.Drawing.Size(56, 20);
@@ -81,8 +80,7 @@ namespace Solvonex.Design
 			this.Controls.Add(label1);
 			this.Controls.Add(HeightNumericUpDown);
 			this.Name = "PointerSwitchToggleEditorPlugIn";
-			System.Drawing.Size tempVar2 = new System.Drawing.Size(384,104);
-			this.Size = tempVar2;
+			this.Size = new System.Drawing.Size(384,104);
 			this.Title = "Pointer Editor";
 			((System.ComponentModel.ISupportInitialize)(this.HeightNumericUpDown)).EndInit();
 			this.ResumeLayout(false);

@@ -66,13 +66,13 @@ namespace Solvonex.Design
             // 
             // label2
             // 
-            ((Solvonex.Classes.ControlBase)(this.label2)).LoadingBegin();
+            this.label2.LoadingBegin();
             this.label2.FocusControl = this.MouseControlStyleComboBox;
             this.label2.Location = new System.Drawing.Point(106, 32);
             this.label2.Name = "label2";
             this.label2.Size = new System.Drawing.Size(102, 18);
             this.label2.Text = "Mouse Control Style";
-            ((Solvonex.Classes.ControlBase)(this.label2)).LoadingEnd();
+            this.label2.LoadingEnd();
             // 
             // KeyboardEnabledCheckBox
             // 
