@@ -24,8 +24,7 @@ namespace Solvonex.Design
 		{
 			// Each sub-page is added at a fixed position, and SetSubPlugInsValue reads them back
 			// by index, so this order must match the indexes used there.
-			ValueDoubleEditorPlugIn valuePlugIn = new ValueDoubleEditorPlugIn();
-			AddSubPlugIn(valuePlugIn, "Value", false);
+			AddSubPlugIn(new ValueDoubleEditorPlugIn(), "Value", false);
 			AddSubPlugIn(new TextFormatDoubleAllEditorPlugIn(), "Text Formatting", false);
 			AddSubPlugIn(new TextLayoutFullEditorPlugin(), "Text Layout", false);
 			AddSubPlugIn(new BorderControlEditorPlugIn(), "Border", false);

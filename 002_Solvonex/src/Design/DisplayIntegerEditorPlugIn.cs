@@ -24,8 +24,7 @@ namespace Solvonex.Design
 		{
 			// Each sub-page is added at a fixed position, and SetSubPlugInsValue reads them back
 			// by index, so this order must match the indexes used there.
-			ValueLongEditorPlugIn valuePlugIn = new ValueLongEditorPlugIn();
-			AddSubPlugIn(valuePlugIn, "Value", false);
+			AddSubPlugIn(new ValueLongEditorPlugIn(), "Value", false);
 			AddSubPlugIn(new TextFormatIntegerEditorPlugIn(), "Text Formatting", false);
 			AddSubPlugIn(new TextLayoutFullEditorPlugin(), "Text Layout", false);
 			AddSubPlugIn(new BorderControlEditorPlugIn(), "Border", false);

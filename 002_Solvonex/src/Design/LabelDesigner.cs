@@ -19,8 +19,7 @@ namespace Solvonex.Design
             // so the verbs list must hold at least four entries before the menu opens or the
             // indexer throws. The state is set here, just before the base shows the menu, so each
             // showing reflects the current link.
-            DesignerVerb Verb = Verbs[0];
-            Verb.Enabled = ((Label)Control).FocusControl != null;
+            Verbs[0].Enabled = ((Label)Control).FocusControl != null;
             Verbs[1].Enabled = ((Label)Control).FocusControl != null;
             Verbs[2].Enabled = ((Label)Control).FocusControl != null;
             Verbs[3].Enabled = ((Label)Control).FocusControl != null;

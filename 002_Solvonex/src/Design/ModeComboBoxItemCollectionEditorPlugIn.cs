@@ -30,10 +30,7 @@ namespace Solvonex.Design
         /// </summary>
         protected override PlugInStandard[] CreatePlugInPool()
         {
-            PlugInStandard[] plugInArray ={
-                new ModeComboBoxItemEditorPlugIn()
-            };
-            return plugInArray;
+            return new PlugInStandard[] { new ModeComboBoxItemEditorPlugIn() };
         }
 
         /// <summary>

@@ -241,15 +241,8 @@ namespace Solvonex.Design
         /// </summary>
         public override void CreateSubPlugIns()
         {
-            Segment7EditorPlugIn seg7;
-            ValueDateTimeEditorPlugIn valueEditor;
-
-            valueEditor = new ValueDateTimeEditorPlugIn();
-            AddSubPlugIn(valueEditor, "Value", false);
-
-            seg7 = new Segment7EditorPlugIn();
-            AddSubPlugIn(seg7, "Segment", false);
-
+            AddSubPlugIn(new ValueDateTimeEditorPlugIn(), "Value", false);
+            AddSubPlugIn(new Segment7EditorPlugIn(), "Segment", false);
             AddSubPlugIn(new OutlineEditorPlugIn(), "Outline", false);
             AddSubPlugIn(new BorderControlEditorPlugIn(), "Border", false);
         }

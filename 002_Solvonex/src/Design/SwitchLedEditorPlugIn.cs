@@ -245,11 +245,9 @@ namespace Solvonex.Design
 
             // The Value page edits the SwitchLed's Value object, separate from the ValueCheckBox
             // on this page.
-            ValueBooleanEditorPlugIn valueBooleanEditorPlugIn = new ValueBooleanEditorPlugIn();
-
             // Registration order fixes each page's index in SubPlugIns, which SetSubPlugInsValue
             // relies on; inserting or reordering a page means updating those indices too.
-            AddSubPlugIn(valueBooleanEditorPlugIn, "Value", false);
+            AddSubPlugIn(new ValueBooleanEditorPlugIn(), "Value", false);
             AddSubPlugIn(new IndicatorSwitchLedEditorPlugIn(), "Indicator", false);
             AddSubPlugIn(new TextLayoutFullEditorPlugin(), "Text Layout", false);
             AddSubPlugIn(new UIControlSwitchLedEditorPlugIn(), "UI Control", false);

@@ -195,8 +195,7 @@ namespace Solvonex.Design
 		{
 			// The order of these calls fixes each sub plugin's position in SubPlugIns, which
 			// SetSubPlugInsValue reads by index.
-			ValueIntegerEditorPlugIn valuePlugIn = new ValueIntegerEditorPlugIn();
-			AddSubPlugIn(valuePlugIn, "Value", false);
+			AddSubPlugIn(new ValueIntegerEditorPlugIn(), "Value", false);
 			AddSubPlugIn(new PointerSwitchPanelEditorPlugIn(), "Pointer", false);
             AddSubPlugIn(new SwitchPanelPanelEditorPlugIn(), "Panel", false);
 			AddSubPlugIn(new UIControlSwitchPanelEditorPlugIn(), "UI Control", false);

@@ -200,44 +200,25 @@ namespace Solvonex.Design
 		/// </summary>
 		public override void CreateSubPlugIns()
 		{
-			PlugInStandard p;
-
 			AddSubPlugIn(new ValueDoubleEditorPlugIn(), "Value", false);
-
-			p = new PointerThermometerEditorPlugIn();
-			AddSubPlugIn(p, "Pointer", false);
-
-			p = new ScaleDisplayLinearEditorPlugIn();
-			AddSubPlugIn(p, "Scale Display", false);
-
-			p = new ScaleRangeLinearEditorPlugIn();
-			AddSubPlugIn(p, "Scale Range", false);
-
-			p = new BorderControlEditorPlugIn();
-			AddSubPlugIn(p, "Border", false);
-
+			AddSubPlugIn(new PointerThermometerEditorPlugIn(), "Pointer", false);
+			AddSubPlugIn(new ScaleDisplayLinearEditorPlugIn(), "Scale Display", false);
+			AddSubPlugIn(new ScaleRangeLinearEditorPlugIn(), "Scale Range", false);
+			AddSubPlugIn(new BorderControlEditorPlugIn(), "Border", false);
 		}
 
 		public override void SetSubPlugInsValue()
 		{
-			PlugInStandard p;
-			
 			// Indexes 0 to 4 follow the order in CreateSubPlugIns; reordering or inserting a
 			// sub-editor there without updating these lines hands each editor another editor's
 			// object.
-			p = SubPlugIns[0];
 			// The "as" cast yields null when Value is not a Thermometer, and then each of these
 			// lines throws NullReferenceException.
-			p.Value = (Value as Thermometer).Value;
-			p = SubPlugIns[1];
-			p.Value = (Value as Thermometer).Pointer;
-			p = SubPlugIns[2];
-			p.Value = (Value as Thermometer).ScaleDisplay;
-			p = SubPlugIns[3];
-			p.Value = (Value as Thermometer).ScaleRange;
-			p = SubPlugIns[4];
-			p.Value = (Value as Thermometer).Border;
-		   
+			SubPlugIns[0].Value = (Value as Thermometer).Value;
+			SubPlugIns[1].Value = (Value as Thermometer).Pointer;
+			SubPlugIns[2].Value = (Value as Thermometer).ScaleDisplay;
+			SubPlugIns[3].Value = (Value as Thermometer).ScaleRange;
+			SubPlugIns[4].Value = (Value as Thermometer).Border;
 		}
 		#endregion
 	}
