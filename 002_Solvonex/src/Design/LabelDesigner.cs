@@ -103,7 +103,7 @@ namespace Solvonex.Design
 				// off the base rules apply unchanged.
 				if ((((Label)this.Component).AutoSize))
 					{
-					return (SelectionRules)(((int)base.SelectionRules) & ~(((int)SelectionRules.LeftSizeable) | ((int)SelectionRules.RightSizeable) | ((int)SelectionRules.TopSizeable) | ((int)SelectionRules.BottomSizeable)));
+					return base.SelectionRules & ~(SelectionRules.LeftSizeable | SelectionRules.RightSizeable | SelectionRules.TopSizeable | SelectionRules.BottomSizeable);
 					}
 				
 				return base.SelectionRules;

@@ -198,12 +198,12 @@ namespace Solvonex.Design
         /// </summary>
         public override void SetSubPlugInsValue()
             {
-            ( SubPlugIns[ 0 ] as PlugInStandard ).Value = ( Value as LedBar ).Value;
-            ( SubPlugIns[ 1 ] as PlugInStandard ).Value = ( Value as LedBar ).Segments;
-            ( SubPlugIns[ 2 ] as PlugInStandard ).Value = ( Value as LedBar ).ColorSections;
-            ( SubPlugIns[ 3 ] as PlugInStandard ).Value = ( Value as LedBar ).ScaleRange;
-            ( SubPlugIns[ 4 ] as PlugInStandard ).Value = ( Value as LedBar ).Outline;
-            ( SubPlugIns[ 5 ] as PlugInStandard ).Value = ( Value as LedBar ).Border;
+            SubPlugIns[ 0 ].Value = ( Value as LedBar ).Value;
+            SubPlugIns[ 1 ].Value = ( Value as LedBar ).Segments;
+            SubPlugIns[ 2 ].Value = ( Value as LedBar ).ColorSections;
+            SubPlugIns[ 3 ].Value = ( Value as LedBar ).ScaleRange;
+            SubPlugIns[ 4 ].Value = ( Value as LedBar ).Outline;
+            SubPlugIns[ 5 ].Value = ( Value as LedBar ).Border;
             }
         }
     }

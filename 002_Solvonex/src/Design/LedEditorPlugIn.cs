@@ -219,9 +219,9 @@ namespace Solvonex.Design
         /// </summary>
         public override void SetSubPlugInsValue()
             {
-            ( SubPlugIns[ 0 ] as PlugInStandard ).Value = ( Value as Led ).Value;
-            ( SubPlugIns[ 1 ] as PlugInStandard ).Value = ( Value as Led ).Indicator;
-            ( SubPlugIns[ 2 ] as PlugInStandard ).Value = ( Value as Led ).Border;
+            SubPlugIns[ 0 ].Value = ( Value as Led ).Value;
+            SubPlugIns[ 1 ].Value = ( Value as Led ).Indicator;
+            SubPlugIns[ 2 ].Value = ( Value as Led ).Border;
             }
         }
     }
