@@ -70,7 +70,7 @@ namespace Solvonex.Design {
 			// label1
 			// 
 			this.label1.LoadingBegin();
-			this.label1.FocusControl = ((System.Windows.Forms.Control)(this.BackColorPicker));
+			this.label1.FocusControl = this.BackColorPicker;
 			this.label1.Location = new System.Drawing.Point(15, 97);
 			this.label1.Name = "label1";
 			this.label1.Size = new System.Drawing.Size(57, 18);
@@ -80,7 +80,7 @@ namespace Solvonex.Design {
 			// label4
 			// 
 			this.label4.LoadingBegin();
-			this.label4.FocusControl = ((System.Windows.Forms.Control)(this.ForeColorPicker));
+			this.label4.FocusControl = this.ForeColorPicker;
 			this.label4.Location = new System.Drawing.Point(17, 73);
 			this.label4.Name = "label4";
 			this.label4.Size = new System.Drawing.Size(55, 18);
@@ -123,7 +123,7 @@ namespace Solvonex.Design {
 			// focusLabel1
 			// 
 			this.focusLabel1.LoadingBegin();
-			this.focusLabel1.FocusControl = ((System.Windows.Forms.Control)(this.NameTextBox));
+			this.focusLabel1.FocusControl = this.NameTextBox;
 			this.focusLabel1.Location = new System.Drawing.Point(38, 10);
 			this.focusLabel1.Name = "focusLabel1";
 			this.focusLabel1.Size = new System.Drawing.Size(34, 14);
