@@ -19,8 +19,7 @@ namespace Solvonex.Design
             // so the verbs list must hold at least four entries before the menu opens or the
             // indexer throws. The state is set here, just before the base shows the menu, so each
             // showing reflects the current link.
-            DesignerVerb Verb = Verbs[0];
-            Verb.Enabled = ((Label)Control).FocusControl != null;
+            Verbs[0].Enabled = ((Label)Control).FocusControl != null;
             Verbs[1].Enabled = ((Label)Control).FocusControl != null;
             Verbs[2].Enabled = ((Label)Control).FocusControl != null;
             Verbs[3].Enabled = ((Label)Control).FocusControl != null;
@@ -104,7 +103,7 @@ namespace Solvonex.Design
 				// off the base rules apply unchanged.
 				if ((((Label)this.Component).AutoSize))
 					{
-					return (SelectionRules)(((int)base.SelectionRules) & ~(((int)SelectionRules.LeftSizeable) | ((int)SelectionRules.RightSizeable) | ((int)SelectionRules.TopSizeable) | ((int)SelectionRules.BottomSizeable)));
+					return base.SelectionRules & ~(SelectionRules.LeftSizeable | SelectionRules.RightSizeable | SelectionRules.TopSizeable | SelectionRules.BottomSizeable);
 					}
 				
 				return base.SelectionRules;
