@@ -190,7 +190,7 @@ namespace Solvonex.Instrumentation.Standard
 				// The hub size is applied before generating, so the required size accounts for the
 				// hub.
 				I_Display.HubRadius = Hub.Size;
-				((IScaleDisplay)I_Display).Generate(pa);
+				I_Display.Generate(pa);
 
 				// RequiredSize is read after the Graphics is disposed, so it must be a value
 				// stored by Generate.
@@ -223,7 +223,7 @@ namespace Solvonex.Instrumentation.Standard
 			I_Display.CenterPoint = new Point((innerWidth / 2), innerHeight / 2);
 			I_Display.Radius = InnerRadius;
 
-			((IScaleDisplay)I_Display).Generate(pa);
+			I_Display.Generate(pa);
 			Size rs = I_Display.RequiredSize;
 
 			// Run a loop to get the best fit, or until it will not fit...
@@ -236,7 +236,7 @@ namespace Solvonex.Instrumentation.Standard
 				// Modify...
 				I_Display.CenterPoint = new Point(innerWidth / 2, innerHeight / 2);
 				I_Display.Radius = radius;
-				((IScaleDisplay)I_Display).Generate(pa);
+				I_Display.Generate(pa);
 				rs = I_Display.RequiredSize;
 
 				if (rs.Width >= innerWidth || rs.Height >= innerHeight)
