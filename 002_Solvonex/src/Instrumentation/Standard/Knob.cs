@@ -222,8 +222,7 @@ namespace Solvonex.Instrumentation.Standard
 				I_Display.Generate ( args );
 			}
 
-			Size size = I_Display.RequiredSize;
-			return size;
+			return I_Display.RequiredSize;
 		}
 
 		protected override void ManualSizeFixup ( int innerWidth, int innerHeight )
@@ -466,7 +465,7 @@ namespace Solvonex.Instrumentation.Standard
 			// is false.
 			IsMouseDown = true;
 			// Focus is taken so that later key presses reach this control.
-			bool ignore = Focus ();
+			Focus ();
 
 			// The reference angle is set before the move handler runs, so in incremental mode the
 			// press alone sweeps zero degrees and leaves the value where it was.

@@ -408,9 +408,7 @@ namespace Solvonex.Instrumentation.Standard
             m_NewLocationY = pt.Y + CenterY - (this.Height / 2);
 
             pt = FocusControl.Location;
-            int X = pt.X;
-            int XOffset = m_AlignOffset;
-            m_NewLocationX = X - XOffset - this.Width;
+            m_NewLocationX = pt.X - m_AlignOffset - this.Width;
             Location = new System.Drawing.Point(m_NewLocationX, m_NewLocationY);
             return;
         }
@@ -424,9 +422,7 @@ namespace Solvonex.Instrumentation.Standard
             if (FocusControl == null)
                 return;
             Point pt = FocusControl.Location;
-            int Y = pt.Y;
-            int YH = FocusControl.Height;
-            m_NewLocationY = Y + (YH / 2) - (this.Height / 2);
+            m_NewLocationY = pt.Y + (FocusControl.Height / 2) - (this.Height / 2);
 
             pt = FocusControl.Location;
             int Left = pt.X + m_AlignOffset;
@@ -441,13 +437,10 @@ namespace Solvonex.Instrumentation.Standard
         /// </summary>
         public void AlignTop()
         {
-            Control cntrl = FocusControl;
-            if (cntrl != null)
+            if (FocusControl != null)
             {
-                Control fc = FocusControl;
-                m_NewLocationY = fc.Top - m_AlignOffset - this.Height;
-                int x = FocusControl.Location.X;
-                m_NewLocationX = x;
+                m_NewLocationY = FocusControl.Top - m_AlignOffset - this.Height;
+                m_NewLocationX = FocusControl.Location.X;
             }
             else
                 return;
@@ -463,8 +456,7 @@ namespace Solvonex.Instrumentation.Standard
         {
             if (FocusControl != null)
             {
-                int HighPoint = FocusControl.Bottom;
-                m_NewLocationY = HighPoint + m_AlignOffset;
+                m_NewLocationY = FocusControl.Bottom + m_AlignOffset;
             }
             else
                 return;

@@ -414,8 +414,7 @@ namespace Solvonex.Instrumentation.Standard
                 p.Graphics.DrawString(top, Font, foregroundBrush, r, sf);
             }
             p.Reset();
-            float dw = digitWidth;
-            DrawDigitBorders(p, dw);
+            DrawDigitBorders(p, digitWidth);
         } //end DoPaint()
 
     #endregion

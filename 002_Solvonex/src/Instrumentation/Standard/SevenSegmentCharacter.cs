@@ -126,9 +126,7 @@ namespace Solvonex.Instrumentation.Standard
 		{
 			// The size comes only from the character shown, so innerWidth and innerHeight are not
 			// used.
-			Size r = ((ISegment7)Segment).GetRequiredSize(Value);
-			
-			return new Size(r.Width, r.Height);
+			return ((ISegment7)Segment).GetRequiredSize(Value);
 		}
 
 		/// <summary>

@@ -369,23 +369,19 @@ namespace Solvonex.Instrumentation.Standard
 		{
 			if (NeedsPeriod && NeedsColon)
 			{
-				Segment7Character c = Segment7Character.DecimalPoint;
-				
 				p.Width = m_ColonWidth;
 				// Integer halves are used. With spacing 4 and width 3 this shifts left by 2 + 1
 				// and back by the same amount.
 				p.Left = p.Left - (DigitSpacing / 2) - (p.Width / 2);
-				((ISegment7)Segment).Draw(p, c);
+				((ISegment7)Segment).Draw(p, Segment7Character.DecimalPoint);
 				p.Left = p.Left + (DigitSpacing / 2) + (p.Width / 2);
 			}
 			else
 			{
 				if (NeedsColon)
 				{
-					Segment7Character c1 = Segment7Character.Colon;
-					
 					p.Width = m_ColonWidth;
-					((ISegment7)Segment).Draw(p, c1);
+					((ISegment7)Segment).Draw(p, Segment7Character.Colon);
 					
 					p.OffsetX(m_ColonWidth + DigitSpacing);
 				}
@@ -427,12 +423,9 @@ namespace Solvonex.Instrumentation.Standard
 			
 			UpdateCharacterCounts();
 			
-			int numChars = m_CharCount;
-			int numColons = m_ColonCount;
-			
 			// This also guards the division below, whose divisor is 0 when no characters are
 			// shown.
-			if (numChars + numColons == 0) return;
+			if (m_CharCount + m_ColonCount == 0) return;
 
 			// A colon is a fifth of a digit wide. Solving W = C*d + K*d/5 + (C+K-1)*s for d gives
 			// this. With W 120, s 2, C 6 and K 2, d = (600 - 70) / 32 = 16 and the colon is 3.

@@ -496,9 +496,7 @@ namespace Solvonex.Instrumentation.Standard
 		protected override bool IsInputKey(Keys keyData)
 		{
             
-            Keys keyCode = (keyData);
-
-			switch  (keyCode)
+			switch  (keyData)
 			{
 				case Keys.Left:
 

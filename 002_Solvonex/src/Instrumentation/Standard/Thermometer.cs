@@ -127,11 +127,7 @@ namespace Solvonex.Instrumentation.Standard
             ScaleRange.Reverse = false;
 
             ScaleDisplay.GeneratorAuto.DesiredIncrement = 0.0;
-
-            {
-                ScaleGeneratorAuto temp = ScaleDisplay.GeneratorAuto;
-                temp.MinTextSpacing = 1.0;
-            }
+            ScaleDisplay.GeneratorAuto.MinTextSpacing = 1.0;
 
             ScaleDisplay.GeneratorStyle = ScaleGeneratorStyle.Auto;
 
