@@ -133,7 +133,7 @@ namespace Solvonex.Instrumentation.Standard
                 width = DigitCount + 1;
             else
                 width = DigitCount;
-            size = ((ISegment7)Segment).GetRequiredSize(0);
+            size = ((ISegment7)Segment).GetRequiredSize(Types.Segment7Character.Blank);
             return new Size((size.Width + DigitSpacing + 1) * width - DigitSpacing, size.Height + 1);
         }
 

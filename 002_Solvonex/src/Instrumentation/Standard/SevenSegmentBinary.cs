@@ -116,7 +116,7 @@ namespace Solvonex.Instrumentation.Standard
             int w;
             int unitWidth;
             Size s;
-            s = ((ISegment7)Segment).GetRequiredSize(0);
+            s = ((ISegment7)Segment).GetRequiredSize(Types.Segment7Character.Blank);
             unitWidth = s.Width + DigitSpacing;
             w = (unitWidth + 1) * DigitCount - DigitSpacing;
             return new Size(w, s.Height + 1);

@@ -85,9 +85,9 @@ namespace Solvonex.Instrumentation.Standard
 		{
 			base.SetDefaults();
 			
-			// The field already holds 0, so this assignment changes nothing but still reaches
+			// The field already holds Blank, so this assignment changes nothing but still reaches
 			// PropertyUpdateDefault in the setter.
-			Value = 0;
+			Value = Segment7Character.Blank;
 			
 			Border.Style = Solvonex.Types.BorderStyleControl.Etched;
 			Border.ThicknessDesired = 3;
