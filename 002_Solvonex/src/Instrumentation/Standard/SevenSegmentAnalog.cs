@@ -127,14 +127,14 @@ namespace Solvonex.Instrumentation.Standard
         /// </summary>
         protected override Size CalculateAutoSize(int innerWidth, int innerHeight)
         {
-            int width;
+            int total_digits;
             Size size;
             if (ShowSign)
-                width = DigitCount + 1;
+                total_digits = DigitCount + 1;
             else
-                width = DigitCount;
+                total_digits = DigitCount;
             size = ((ISegment7)Segment).GetRequiredSize(Types.Segment7Character.Blank);
-            return new Size((size.Width + DigitSpacing + 1) * width - DigitSpacing, size.Height + 1);
+            return new Size((size.Width + DigitSpacing + 1) * total_digits - DigitSpacing, size.Height + 1);
         }
 
         /// <summary>
@@ -321,7 +321,7 @@ namespace Solvonex.Instrumentation.Standard
             int digit_width;
             int start_pos;
             int total_digits;
-            bool toggle;
+            bool overflow;
 
             p.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias;
             ((IOutline)Outline).Draw(p);
@@ -355,7 +355,7 @@ namespace Solvonex.Instrumentation.Standard
             }
 
             //the value does not fit into the digits
-            toggle = value.Length > DigitCount;
+            overflow = value.Length > DigitCount;
 
             //Set the color
             p.Color = this.Segment.ColorOn;
@@ -389,7 +389,7 @@ namespace Solvonex.Instrumentation.Standard
                 // On overflow every cell shows '>' or '<' by sign instead of a cut-off number.
                 // With DigitCount 5 and Precision 1, 12345.6 gives "123456", six digits, which
                 // overflows.
-                if (toggle)
+                if (overflow)
                 {
                     if (this.Value.AsDouble < 0)
                         ((ISegment7)Segment).Draw(p, this.Segment.ConvertChar('<'));
@@ -404,7 +404,7 @@ namespace Solvonex.Instrumentation.Standard
             }
 
             //place the decimal point between the digits
-            if (this.Precision > 0 && !toggle)
+            if (this.Precision > 0 && !overflow)
             {
                 // After the loop, p sits where the next cell would start. Stepping back Precision
                 // cell pitches reaches the first fraction digit. Moving back by half the point

@@ -264,7 +264,7 @@ namespace Solvonex.Instrumentation.Standard
             string value;
             int digit_width;
             int start_pos;
-            bool toggle;
+            bool overflow;
 
             //Paint Outline and inner section of control
             p.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias;
@@ -274,7 +274,7 @@ namespace Solvonex.Instrumentation.Standard
 
             //the value does not fit into the digits
             //(long.MinValue has no positive counterpart; its own binary text is that of its magnitude)
-            toggle = Convert.ToString(this.Value.AsLong == long.MinValue ? long.MinValue : Math.Abs(this.Value.AsLong), 2).Length > DigitCount;
+            overflow = Convert.ToString(this.Value.AsLong == long.MinValue ? long.MinValue : Math.Abs(this.Value.AsLong), 2).Length > DigitCount;
 
             //Each digit is next to each other so we need to calc. the sharable digit width
             digit_width = ((int)p.Width - this.DigitSpacing * (DigitCount - 1)) / DigitCount;
@@ -297,7 +297,7 @@ namespace Solvonex.Instrumentation.Standard
             {
                 // value[s] is read only when there is no overflow, and relies on the formatted
                 // string having at least DigitCount characters.
-                if (toggle)
+                if (overflow)
                 {
                     if (this.Value.AsLong >= 0)
                         ((ISegment7)Segment).Draw(p, this.Segment.ConvertChar('>'));
