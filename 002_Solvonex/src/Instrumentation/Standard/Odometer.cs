@@ -120,16 +120,16 @@ namespace Solvonex.Instrumentation.Standard
         protected override System.Drawing.Size CalculateAutoSize(int innerWidth, int innerHeight)
         {
             double height = Font.GetHeight();
-            double wshift = 1.5;
+            double hshift = 1.5;
 
-            int iwidthshift = (int)(height * wshift);
+            int iheightshift = (int)(height * hshift);
 
-            double dheightshift = (Font.GetHeight() * 1.5);
-            int iheightshift = (int)(dheightshift * Digits.Count);
+            double dwidthshift = (Font.GetHeight() * 1.5);
+            int iwidthshift = (int)(dwidthshift * Digits.Count);
 
-            m_LastAutoSizeHeight = iwidthshift;
+            m_LastAutoSizeHeight = iheightshift;
 
-            return new System.Drawing.Size(iheightshift, iwidthshift);
+            return new System.Drawing.Size(iwidthshift, iheightshift);
         }
 
         public override void LoadingEnd()
@@ -379,16 +379,16 @@ namespace Solvonex.Instrumentation.Standard
                 string nextStr = s.Substring(s.Length - 1 - j, 1);
 
                 System.Drawing.RectangleF r = new System.Drawing.RectangleF(p.Right - (j + 1) * digitWidth, p.Top, digitWidth, p.Height);
-                int ss = Convert.ToInt32(nextStr, System.Globalization.CultureInfo.CurrentCulture);
+                int digit = Convert.ToInt32(nextStr, System.Globalization.CultureInfo.CurrentCulture);
                 string top, bottom;
-                if (ss == 9)
+                if (digit == 9)
                     top = "0";
                 else
-                    top = Convert.ToString(ss + 1, System.Globalization.CultureInfo.CurrentCulture);
-                if (ss == 0)
+                    top = Convert.ToString(digit + 1, System.Globalization.CultureInfo.CurrentCulture);
+                if (digit == 0)
                     bottom = "9";
                 else
-                    bottom = Convert.ToString(ss - 1, System.Globalization.CultureInfo.CurrentCulture);
+                    bottom = Convert.ToString(digit - 1, System.Globalization.CultureInfo.CurrentCulture);
 
                 System.Drawing.Brush foregroundBrush = null;
                 if (j < Tenths.Count)
@@ -402,7 +402,7 @@ namespace Solvonex.Instrumentation.Standard
                     shift = verticalOffset * offset;
                 else
                     shift = 0f;
-                if (ss != 9)
+                if (digit != 9)
                     isShifting = false;
 
                 //digit stack: current digit with its neighbours above and below
