@@ -365,7 +365,7 @@ namespace Solvonex.Instrumentation.Standard
 		/// block gets one. The decimal point is centred in the preceding gap and then the position
 		/// is restored, so it uses no layout width.
 		/// </summary>
-		private void DrawBlock(Solvonex.Classes.PaintArgs p, ref bool NeedsColon, int Value, int Length, bool NeedsPeriod)
+		private void DrawBlock(Solvonex.Classes.PaintArgs p, ref bool NeedsColon, int BlockValue, int Length, bool NeedsPeriod)
 		{
 			if (NeedsPeriod && NeedsColon)
 			{
@@ -393,21 +393,21 @@ namespace Solvonex.Instrumentation.Standard
 			// The values never exceed Length digits, because the hour is at most 23, minutes and
 			// seconds at most 59, and milliseconds at most 999. For example, 7 becomes "07" and a
 			// millisecond value of 5 becomes "005".
-			string valueString = Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture);
+			string valueString = Convert.ToString(BlockValue, System.Globalization.CultureInfo.InvariantCulture);
 			
 			while (valueString.Length < Length)
 			{
 				valueString = '0' + valueString;
 			}
 			
-			Segment7Character c2;
+			Segment7Character c;
 			
 			for (int i = 0; i < Length; i++)
 			{
-				c2 = Segment.ConvertChar(valueString[i]);
+				c = Segment.ConvertChar(valueString[i]);
 				
 				p.Width = m_DigitWidth;
-				((ISegment7)Segment).Draw(p, c2);
+				((ISegment7)Segment).Draw(p, c);
 				p.OffsetX(m_DigitWidth + DigitSpacing);
 			}
 		}
