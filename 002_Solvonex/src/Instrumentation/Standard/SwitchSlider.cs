@@ -521,7 +521,7 @@ namespace Solvonex.Instrumentation.Standard
         {
             Rectangle slideRect;
             RectangleF textRect;
-            int marginCols;
+            int margin;
             int tempValue;
             int i;
             int textX;
@@ -535,34 +535,34 @@ namespace Solvonex.Instrumentation.Standard
             SizeF textSize;
 
             m_InnerRect = p.DrawRectangleInt;
-            marginCols = 0;
+            margin = 0;
 
             // The top and bottom margins must fit half the pointer and half the taller label, plus
             // 2, so the end positions are drawn fully inside. A pointer height of 11 needs at
             // least ceil(5.5) + 2 = 8.
-            marginCols = (int)Math.Max(marginCols, Math.Ceiling(Pointer.Height / 2f) + 2);
+            margin = (int)Math.Max(margin, Math.Ceiling(Pointer.Height / 2f) + 2);
 
             textHeight = p.TextSize(ScaleDisplay.TextActiveFont).Height / 2f;
-            marginCols = (int)Math.Max(marginCols, Math.Ceiling(textHeight) + 2);
+            margin = (int)Math.Max(margin, Math.Ceiling(textHeight) + 2);
 
             textHeight = p.TextSize(ScaleDisplay.TextInactiveFont).Height / 2f;
-            marginCols = (int)Math.Max(marginCols, Math.Ceiling(textHeight) + 2);
+            margin = (int)Math.Max(margin, Math.Ceiling(textHeight) + 2);
 
             // These scale bounds are stored for the mouse handlers, so mouse hit testing always
             // uses the geometry of the last paint.
-            m_ScaleTop = (int) p.Top + marginCols;
-            m_ScaleBottom = (int) p.Bottom - marginCols;
+            m_ScaleTop = (int) p.Top + margin;
+            m_ScaleBottom = (int) p.Bottom - margin;
             m_ScaleHeight = m_ScaleBottom - m_ScaleTop;
 
             if (ScaleDisplay.Direction == SideDirection.Left)
             {
                 // The slide track reaches half a margin beyond each end of the scale. With Left
                 // direction the pointer sits at the left edge and the labels to its right.
-                slideRect = new Rectangle(2, m_ScaleTop - marginCols / 2, Pointer.Width, m_ScaleHeight + marginCols);
+                slideRect = new Rectangle(2, m_ScaleTop - margin / 2, Pointer.Width, m_ScaleHeight + margin);
             }
             else
             {
-                slideRect = new Rectangle((int) p.Right - 2 - Pointer.Width, m_ScaleTop - marginCols / 2, Pointer.Width, m_ScaleHeight + marginCols);
+                slideRect = new Rectangle((int) p.Right - 2 - Pointer.Width, m_ScaleTop - margin / 2, Pointer.Width, m_ScaleHeight + margin);
             }
 
             // Value is clamped only for drawing, and Value itself is left unchanged.
