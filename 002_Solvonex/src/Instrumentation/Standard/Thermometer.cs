@@ -507,7 +507,7 @@ namespace Solvonex.Instrumentation.Standard
 
             // When Top is 0, the tube reaches down to the bulb centre. For example, Bottom 203 and
             // BulbWidth 24 give a height of 191.
-            RectangleF r1 = new RectangleF(fWidthCenterRaw - (Pointer.TubeWidth / 2.0F), p.Top,
+            RectangleF rectTube = new RectangleF(fWidthCenterRaw - (Pointer.TubeWidth / 2.0F), p.Top,
                 Pointer.TubeWidth, p.Bottom - (Pointer.BulbWidth / 2.0F));
 
             // Width and height are one less than BulbWidth so the outline drawn later stays inside
@@ -519,50 +519,50 @@ namespace Solvonex.Instrumentation.Standard
             // This must be set before I_Display.Draw.
             if (ScaleDisplay.Direction == SideDirection.Right)
             {
-                I_Display.EdgeRef = (int)r1.Right + I_Display.Margin;
+                I_Display.EdgeRef = (int)rectTube.Right + I_Display.Margin;
             }
 
             else
             {
-                I_Display.EdgeRef = (int)r1.Left - I_Display.Margin;
+                I_Display.EdgeRef = (int)rectTube.Left - I_Display.Margin;
             }
 
-            float iValue = I_Display.ValueToPixels(Value.AsDouble) - 1;
+            float fValue = I_Display.ValueToPixels(Value.AsDouble) - 1;
 
             // Out-of-range values are clamped so the fill's rounded top stays within the tube.
-            if (iValue < r1.Top)
+            if (fValue < rectTube.Top)
             {
-                iValue = r1.Top;
+                fValue = rectTube.Top;
             }
 
-            else if (iValue > r1.Bottom)
+            else if (fValue > rectTube.Bottom)
             {
-                iValue = r1.Bottom;
+                fValue = rectTube.Bottom;
             }
 
-            Color cColor3 = PaintArgs.Darken2(Pointer.BackColor);
-            Color cColor4 = PaintArgs.ToBright(Pointer.BackColor);
+            Color cBackDark = PaintArgs.Darken2(Pointer.BackColor);
+            Color cBackBright = PaintArgs.ToBright(Pointer.BackColor);
 
             // The painting order is back tube, then fill, then bulb, then outline, then scale.
             // Each later layer covers the earlier ones.
             using (GraphicsPath path = new GraphicsPath())
             {
-                path.AddArc(r1.Left, r1.Top, Pointer.TubeWidth, Pointer.TubeWidth, 180.0F, 180.0F);
+                path.AddArc(rectTube.Left, rectTube.Top, Pointer.TubeWidth, Pointer.TubeWidth, 180.0F, 180.0F);
                 // FillPath closes the figure from the arc down to this bottom line.
-                path.AddLine(r1.Right, r1.Bottom, r1.Left, r1.Bottom);
-                p.Graphics.FillPath(p.BrushGradient(r1, cColor3, cColor4, 0, 0.25F, false), path);
+                path.AddLine(rectTube.Right, rectTube.Bottom, rectTube.Left, rectTube.Bottom);
+                p.Graphics.FillPath(p.BrushGradient(rectTube, cBackDark, cBackBright, 0, 0.25F, false), path);
             }
 
 
-            Color cColor1 = PaintArgs.Darken2(Pointer.ForeColor);
-            Color cColor2 = PaintArgs.ToBright(Pointer.ForeColor);
+            Color cForeDark = PaintArgs.Darken2(Pointer.ForeColor);
+            Color cForeBright = PaintArgs.ToBright(Pointer.ForeColor);
 
             using (GraphicsPath path = new GraphicsPath())
             {
-                path.AddArc(r1.Left, iValue, Pointer.TubeWidth, Pointer.TubeWidth, 180.0F, 180.0F);
-                path.AddLine(r1.Right, r1.Bottom, r1.Left, r1.Bottom);
+                path.AddArc(rectTube.Left, fValue, Pointer.TubeWidth, Pointer.TubeWidth, 180.0F, 180.0F);
+                path.AddLine(rectTube.Right, rectTube.Bottom, rectTube.Left, rectTube.Bottom);
                 // The fill uses the same rectangle as the back tube so both gradients line up.
-                p.Graphics.FillPath(p.BrushGradient(r1, cColor1, cColor2, 0, 0.25F, false), path);
+                p.Graphics.FillPath(p.BrushGradient(rectTube, cForeDark, cForeBright, 0, 0.25F, false), path);
             }
 
 
@@ -571,19 +571,19 @@ namespace Solvonex.Instrumentation.Standard
                 innerCirclePath.AddEllipse(rectRawBulb);
                 PathGradientBrush innerBulbRef = new PathGradientBrush(innerCirclePath);
 
-                innerBulbRef.CenterColor = cColor2;
+                innerBulbRef.CenterColor = cForeBright;
 
                 // The highlight is offset up and left by a quarter of the tube width. For example,
                 // TubeWidth 12 gives 3 pixels each way from the bulb centre.
                 innerBulbRef.CenterPoint = new PointF(fWidthCenterRaw - (Pointer.TubeWidth / 4.0F), (p.Bottom - (Pointer.BulbWidth / 2.0F)) - (Pointer.TubeWidth / 4.0F)); 
 
-                innerBulbRef.SurroundColors = new Color[1] { cColor1 };
+                innerBulbRef.SurroundColors = new Color[1] { cForeDark };
 
                 p.Graphics.FillPath(innerBulbRef, innerCirclePath);
                 innerBulbRef.Dispose();
             }
 
-            p.Graphics.DrawEllipse(p.Pen(cColor1), rectRawBulb);
+            p.Graphics.DrawEllipse(p.Pen(cForeDark), rectRawBulb);
 
             I_Display.Draw(p);
         }
