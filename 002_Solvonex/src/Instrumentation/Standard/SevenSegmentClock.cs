@@ -363,27 +363,23 @@ namespace Solvonex.Instrumentation.Standard
 		/// block gets one. The decimal point is centred in the preceding gap and then the position
 		/// is restored, so it uses no layout width.
 		/// </summary>
-		private void DrawBlock(Solvonex.Classes.PaintArgs p, ref bool NeedsColon, int Value, int Length, bool NeedsPeriod)
+		private void DrawBlock(Solvonex.Classes.PaintArgs p, ref bool NeedsColon, int BlockValue, int Length, bool NeedsPeriod)
 		{
 			if (NeedsPeriod && NeedsColon)
 			{
-				Segment7Character c = Segment7Character.DecimalPoint;
-				
 				p.Width = m_ColonWidth;
 				// Integer halves are used. With spacing 4 and width 3 this shifts left by 2 + 1
 				// and back by the same amount.
 				p.Left = p.Left - (DigitSpacing / 2) - (p.Width / 2);
-				((ISegment7)Segment).Draw(p, c);
+				((ISegment7)Segment).Draw(p, Segment7Character.DecimalPoint);
 				p.Left = p.Left + (DigitSpacing / 2) + (p.Width / 2);
 			}
 			else
 			{
 				if (NeedsColon)
 				{
-					Segment7Character c1 = Segment7Character.Colon;
-					
 					p.Width = m_ColonWidth;
-					((ISegment7)Segment).Draw(p, c1);
+					((ISegment7)Segment).Draw(p, Segment7Character.Colon);
 					
 					p.OffsetX(m_ColonWidth + DigitSpacing);
 				}
@@ -395,21 +391,21 @@ namespace Solvonex.Instrumentation.Standard
 			// The values never exceed Length digits, because the hour is at most 23, minutes and
 			// seconds at most 59, and milliseconds at most 999. For example, 7 becomes "07" and a
 			// millisecond value of 5 becomes "005".
-			string valueString = Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture);
+			string valueString = Convert.ToString(BlockValue, System.Globalization.CultureInfo.InvariantCulture);
 			
 			while (valueString.Length < Length)
 			{
 				valueString = '0' + valueString;
 			}
 			
-			Segment7Character c2;
+			Segment7Character c;
 			
 			for (int i = 0; i < Length; i++)
 			{
-				c2 = Segment.ConvertChar(valueString[i]);
+				c = Segment.ConvertChar(valueString[i]);
 				
 				p.Width = m_DigitWidth;
-				((ISegment7)Segment).Draw(p, c2);
+				((ISegment7)Segment).Draw(p, c);
 				p.OffsetX(m_DigitWidth + DigitSpacing);
 			}
 		}
@@ -425,12 +421,9 @@ namespace Solvonex.Instrumentation.Standard
 			
 			UpdateCharacterCounts();
 			
-			int numChars = m_CharCount;
-			int numColons = m_ColonCount;
-			
 			// This also guards the division below, whose divisor is 0 when no characters are
 			// shown.
-			if (numChars + numColons == 0) return;
+			if (m_CharCount + m_ColonCount == 0) return;
 
 			// A colon is a fifth of a digit wide. Solving W = C*d + K*d/5 + (C+K-1)*s for d gives
 			// this. With W 120, s 2, C 6 and K 2, d = (600 - 70) / 32 = 16 and the colon is 3.

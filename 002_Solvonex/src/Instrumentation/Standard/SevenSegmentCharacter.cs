@@ -83,9 +83,9 @@ namespace Solvonex.Instrumentation.Standard
 		{
 			base.SetDefaults();
 			
-			// The field already holds 0, so this assignment changes nothing but still reaches
+			// The field already holds Blank, so this assignment changes nothing but still reaches
 			// PropertyUpdateDefault in the setter.
-			Value = 0;
+			Value = Segment7Character.Blank;
 			
 			Border.Style = Solvonex.Types.BorderStyleControl.Etched;
 			Border.ThicknessDesired = 3;
@@ -124,9 +124,7 @@ namespace Solvonex.Instrumentation.Standard
 		{
 			// The size comes only from the character shown, so innerWidth and innerHeight are not
 			// used.
-			Size r = ((ISegment7)Segment).GetRequiredSize(Value);
-			
-			return new Size(r.Width, r.Height);
+			return ((ISegment7)Segment).GetRequiredSize(Value);
 		}
 
 		/// <summary>
