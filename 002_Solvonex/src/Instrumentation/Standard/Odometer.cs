@@ -44,7 +44,7 @@ namespace Solvonex.Instrumentation.Standard
 #if Standard
             if (m_License != null)
             {
-                m_License.Dispose();
+                ((IDisposable)m_License).Dispose();
                 m_License = null;
             }
 #endif
