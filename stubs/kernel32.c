@@ -1,6 +1,6 @@
 /*
  * Stands in for: kernel32.dll GetTickCount (Windows), declared by the program's Timing class
- * (frmOBDScanMain.9.vb: Private Declare Function GetTickCount Lib "kernel32" () As Integer).
+ * (frmOBDScanMain.Triggers.vb: Private Declare Function GetTickCount Lib "kernel32" () As Integer).
  *
  * Returns the milliseconds since the system started, as a 32-bit count that wraps like Windows'
  * DWORD. Mono finds this library under the declared name "kernel32" through the dllmap in
