@@ -11,7 +11,7 @@ namespace Solvonex.Tests
 {
 	/// <summary>
 	/// The Plot as the program's Graph/Log tab builds it (Plot1 in frmOBDScanMain.Designer.vb) and
-	/// drives it (Button2_Click in frmOBDScanMain.8.vb).
+	/// drives it (Button2_Click in frmOBDScanMain.CodesVinLog.vb).
 	/// </summary>
 	public class PlotTests
 	{
