@@ -322,8 +322,8 @@ Partial Public Class frmOBDScanMain
 
         textECU.Text = ""
 
-        ' Mask &H1 clears the FTDI receive buffer so stale bytes are not parsed as this reply.
-        If (FTDI_USB.FT_Purge(lngHandle, &H1)) <> 0 Then
+        ' FT_PURGE_RX clears the FTDI receive buffer so stale bytes are not parsed as this reply.
+        If (FTDI_USB.FT_Purge(lngHandle, FT_PURGE_RX)) <> FT_OK Then
             MsgBox("USB Purge Failed")
             Exit Sub
         End If
@@ -717,7 +717,7 @@ Partial Public Class frmOBDScanMain
         ldl = New DataLog
 
         If Serial = False Then
-            If FTDI_USB.FT_Purge(lngHandle, &H1) <> 0 Then
+            If FTDI_USB.FT_Purge(lngHandle, FT_PURGE_RX) <> FT_OK Then
                 MsgBox("USB Purge Failed")
                 Exit Sub
             End If

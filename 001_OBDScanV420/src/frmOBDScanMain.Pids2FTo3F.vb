@@ -583,7 +583,7 @@ repeat22:
         ElseIf lngHandle > 1 Then
             ' A nonzero status from FT_Close means the USB link did not close. The message is
             ' shown, and shutdown continues anyway.
-            If FT_Close(lngHandle) <> 0 Then
+            If FT_Close(lngHandle) <> FT_OK Then
                 textECU.Text = "USB Close Failed"
             End If
         End If
