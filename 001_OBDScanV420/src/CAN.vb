@@ -6,7 +6,6 @@ Module CAN
     ''' </summary>
     Public Sub GetCANmessages(ByVal err_mes As String)
         Dim buf As String = ""
-        Dim temp As String
         Dim in_buf As String
         Dim out_buf As String
         Dim result As Short
@@ -18,8 +17,7 @@ Module CAN
         wait_sync(err_mes)
         buf &= OBDinput(err_mes)
         If Not bQuit Then
-            temp = "A00101"
-            result = OBDoutput(temp)
+            result = OBDoutput("A00101")
             in_buf = ""
             stime = otiming.CurrentTime
             ' DoEvents keeps the form responsive while polling; bQuit is checked on every pass.
@@ -45,11 +43,9 @@ Module CAN
     ''' </summary>
     Public Function set_CAN_ID(ByVal ID As String, ByVal err_mes As String) As Boolean
 
-        Dim buf As String
         Dim result As Short
         Dim rcv As String = OBDinput(err_mes)
-        buf = "C8"
-        result = OBDoutput(buf)
+        result = OBDoutput("C8")
         result = OBDoutput(ID)
         Get_ack()
 
@@ -76,15 +72,13 @@ Module CAN
         Dim outpass As String
 
         outpass = Chr(2) & Chr(9) & Chr(2) & Chr(0) & Chr(0) & Chr(0) & Chr(0) & Chr(0)
-        Dim buf As String = Chr(&HCC)
-        result = OBDoutput(buf)
+        result = OBDoutput(Chr(&HCC))
         result = OBDoutput(outpass)
         Get_ack()
     End Sub
 
     Public Sub Get_ack()
-        Dim buf As String
-        buf = get_scan_in(2)
+        get_scan_in(2)
     End Sub
 
 End Module

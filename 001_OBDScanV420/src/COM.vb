@@ -13,15 +13,11 @@ Module COM
     ''' waiting.
     ''' </summary>
     Public Function read_serial() As String
-        Dim buf As String
-        buf = COMX.ReadExisting
-        Return buf
+        Return COMX.ReadExisting
     End Function
 
     Public Function com_buf_cnt() As Integer
-        Dim result As Integer
-        result = COMX.BytesToRead
-        Return result
+        Return COMX.BytesToRead
     End Function
 
 #End Region

@@ -49,7 +49,6 @@ Partial Public Class frmOBDScanMain
 
         Dim A As Single
         Dim strMSG, data, myMode As String
-        Dim szoa1 As String
 
         ' Like the other getters here, this leaves the raw byte in OA0, the formatted value in
         ' OA1, the unit in OA2 and the label in OA3. A later getter overwrites all four, so
@@ -68,8 +67,7 @@ Partial Public Class frmOBDScanMain
         OA1 = Format((A / 255.0F) * 100.0F, " ###0")
         OA2 = "%"
         OA3 = "Calculated Load -------- "
-        szoa1 = OA1
-        get_cal_load = szoa1
+        get_cal_load = OA1
 
     End Function
 

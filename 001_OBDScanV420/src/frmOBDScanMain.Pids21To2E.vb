@@ -247,7 +247,6 @@ Partial Public Class frmOBDScanMain
 		Dim tempstr As String
 		Dim A, B, C, D, res As Double
 		Dim strres As String
-		Dim strres1 As String
 		
 		' Two decimal digits: offset 0 gives "09", a freeze frame's offset 1 gives "10".
 		tempstr = Format(9 + intMode2_offset, "00")
@@ -275,8 +274,7 @@ Partial Public Class frmOBDScanMain
 		res = ((C * 256) + D - 32768) * (1 / 256)
 		OA0 = CSng(Str(res)) 'Current Reference Voltage
 		
-		strres1 = OA1
-		get_O2_WR = strres1
+		get_O2_WR = OA1
 		
 	End Function
 	
@@ -284,7 +282,6 @@ Partial Public Class frmOBDScanMain
 		Dim tempstr As String
 		Dim A, B, res As Double
 		Dim strres As String
-		Dim strres1 As String
 		
 		tempstr = Format(9 + intMode2_offset, "00")
 		strres = get_ecu_PID(mode, PID, tempstr)
@@ -300,8 +297,7 @@ Partial Public Class frmOBDScanMain
 		OA0 = res 'current O2 air ratio
 		OA1 = Format(res.ToString(" #0.000"), "")
 		
-		strres1 = OA1
-		get_O2_WR_lambda = strres1
+		get_O2_WR_lambda = OA1
 	End Function
 	
 	Function get_O2_WRa_I(ByRef mode As String, ByRef PID As String) As String
@@ -358,7 +354,7 @@ Partial Public Class frmOBDScanMain
 	Function get_dtw_MIL(ByRef mode As Integer) As String
 		Dim tempstr As String
 		Dim A, B, res As Double
-		Dim strres, strres1 As String
+		Dim strres As String
 		
 		tempstr = "0" & Mid(Str(7 + intMode2_offset), 2, 1)
 		strres = get_ecu_PID(strMode, "21", tempstr)
@@ -381,14 +377,13 @@ Partial Public Class frmOBDScanMain
 		
 		OA3 = "Distance with MIL" & " ------- "
 		
-		strres1 = OA1
-		get_dtw_MIL = strres1
+		get_dtw_MIL = OA1
 	End Function
 	
 	Function get_rel_fuel_press(ByRef mode As Integer) As String
 		Dim tempstr As String
 		Dim A, B, res As Double
-		Dim strres, strres1 As String
+		Dim strres As String
 		
 		' strMode is shared state, so later readers that pass strMode will also request mode "01".
 		strMode = "01"
@@ -414,14 +409,13 @@ Partial Public Class frmOBDScanMain
 		
 		OA3 = "Fuel press." & " ----------- "
 		
-		strres1 = OA1
-		get_rel_fuel_press = strres1
+		get_rel_fuel_press = OA1
 	End Function
 	
 	Function get_fuel_press_hi(ByRef mode As Integer) As String
 		Dim tempstr As String
 		Dim A, B, res As Double
-		Dim strres, strres1 As String
+		Dim strres As String
 		
 		strMode = "01"
 		
@@ -446,8 +440,7 @@ Partial Public Class frmOBDScanMain
 		
 		OA3 = "Fuel press." & " ----------- "
 		
-		strres1 = OA1
-		get_fuel_press_hi = strres1
+		get_fuel_press_hi = OA1
 	End Function
 	
 	Function get_O2S1_WR_V(ByRef mode As Integer) As String
@@ -592,7 +585,7 @@ Partial Public Class frmOBDScanMain
 	Function get_CMD_EGR(ByRef mode As Integer) As String
 		Dim tempstr As String
 		Dim A As Single
-		Dim strres, strres1 As String
+		Dim strres As String
 		
 		tempstr = "0" & Mid(Str(6 + intMode2_offset), 2, 1)
 		strres = get_ecu_PID(strMode, "2C", tempstr)
@@ -606,14 +599,13 @@ Partial Public Class frmOBDScanMain
 		OA2 = "%"
 		OA3 = "CMD EGR open" & " ---------- "
 		
-		strres1 = OA1
-		get_CMD_EGR = strres1
+		get_CMD_EGR = OA1
 	End Function
 	
 	Function get_EGR_ErrOR(ByRef mode As Integer) As String
 		Dim tempstr As String
 		Dim A As Single
-		Dim strres, strres1 As String
+		Dim strres As String
 		
 		tempstr = "0" & Mid(Str(6 + intMode2_offset), 2, 1)
 		strres = get_ecu_PID(strMode, "2D", tempstr)
@@ -626,14 +618,13 @@ Partial Public Class frmOBDScanMain
 		OA2 = "%"
 		OA3 = "EGR Error" & " ------------- "
 		
-		strres1 = OA1
-		get_EGR_ErrOR = strres1
+		get_EGR_ErrOR = OA1
 	End Function
 	
 	Function get_EVAP_PCT(ByRef mode As Integer) As String
 		Dim tempstr As String
 		Dim A As Single
-		Dim strres, strres1 As String
+		Dim strres As String
 		
 		
 		tempstr = "0" & Mid(Str(6 + intMode2_offset), 2, 1)
@@ -647,8 +638,7 @@ Partial Public Class frmOBDScanMain
 		OA2 = "%"
 		OA3 = "CMD EVAP Purge" & " -------- "
 		
-		strres1 = OA1
-		get_EVAP_PCT = strres1
+		get_EVAP_PCT = OA1
 	End Function
 
 End Class

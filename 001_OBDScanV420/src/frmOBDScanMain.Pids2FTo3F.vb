@@ -11,7 +11,6 @@ Partial Public Class frmOBDScanMain
         Dim temp As String
         Dim valx As Single
         Dim ECU_response As String
-        Dim PID_str As String
         ' Str pads a positive number with a leading space, so Mid(..., 2, 1) takes its first
         ' digit: offset 0 gives "06" and offset 1 gives "07". The sum must stay below 10, or only
         ' its first digit is kept.
@@ -26,15 +25,13 @@ Partial Public Class frmOBDScanMain
         OA1 = Format(((valx / 255) * 100).ToString(" #00"), "")
         OA2 = "%"
         OA3 = "Fuel Level ------------ "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Public Function get_WARM_UPS(ByRef mode As Integer) As String
         Dim temp As String
         Dim val_dual As Integer
         Dim ECU_response As String
-        Dim PID_str As String
         temp = "0" + Mid(Str(6 + intMode2_offset), 2, 1)
         ECU_response = Me.get_ecu_PID(strMode, "30", temp)
         temp = Mid$(ECU_response, 12 + (intMode2_offset * 2), 2)
@@ -43,15 +40,13 @@ Partial Public Class frmOBDScanMain
         OA1 = Str$(Int(val_dual))
         OA2 = "Times"
         OA3 = "Num. Warm Ups --------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_CLR_DIST(ByRef mode As Integer) As String
         Dim temp, temp1 As String
         Dim valx, valx1 As Single
         Dim ECU_response As String
-        Dim PID_str As String
         temp = "0" + Mid(Str(7 + intMode2_offset), 2, 1)
         ECU_response = Me.get_ecu_PID(strMode, "31", temp)
         temp = Mid$(ECU_response, 12 + (intMode2_offset * 2), 2)
@@ -70,15 +65,13 @@ Partial Public Class frmOBDScanMain
             OA2 = "Mi."
         End If
         OA3 = "Dist. since CLR ------- "
-        PID_str = OA1
-        get_CLR_DIST = PID_str
+        get_CLR_DIST = OA1
     End Function
 
     Function get_EVAP_VP(ByRef mode As Integer) As String
         Dim temp, temp1 As String
         Dim valx, valx1 As Double
         Dim ECU_response As String
-        Dim pidstr As String
         temp = "0" + Mid(Str(7 + intMode2_offset), 2, 1)
         ECU_response = Me.get_ecu_PID(strMode, "32", temp)
         temp = Mid$(ECU_response, 12 + (intMode2_offset * 2), 2)
@@ -100,15 +93,13 @@ Partial Public Class frmOBDScanMain
             OA2 = "inH2O."
         End If
         OA3 = "EVAP press. ----------- "
-        pidstr = OA1
-        get_EVAP_VP = pidstr
+        get_EVAP_VP = OA1
     End Function
 
     Public Function get_BARO(ByRef mode As Integer) As String
         Dim temp As String
         Dim valx, valy As Double
         Dim ECU_response As String
-        Dim pidstr As String
         temp = "0" + Mid(Str(6 + intMode2_offset), 2, 1)
         ECU_response = Me.get_ecu_PID(strMode, "33", temp)
         temp = Mid$(ECU_response, 12 + (intMode2_offset * 2), 2)
@@ -125,25 +116,21 @@ Partial Public Class frmOBDScanMain
             OA2 = "InHg"
         End If
         OA3 = "BARO press. ----------- "
-        pidstr = OA1
-        Return pidstr
+        Return OA1
     End Function
 
     Public Function get_O2S1_WRa_I(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         valx = Me.get_O2_WRa_I("01", "34")
         OA0 = valx
         OA1 = Str$(valx)
         OA2 = "I"
         OA3 = "O2S1 Sensor ----------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_O2S1_WRa_lambda(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         ' AF_pid is form-level state. It is assigned before the lambda read and keeps the last
         ' sensor PID requested.
         AF_pid = "34"
@@ -152,190 +139,160 @@ Partial Public Class frmOBDScanMain
         OA1 = Format(valx.ToString(" 0.000"), "")
         OA2 = " Lambda"
         OA3 = "O2S1 Sensor ----------- "
-        PID_str = OA1
-        get_O2S1_WRa_lambda = PID_str
+        get_O2S1_WRa_lambda = OA1
     End Function
 
     Public Function get_O2S2_WRa_I(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         valx = Me.get_O2_WRa_I("01", "35")
         OA0 = valx
         OA1 = Str$(Int(valx))
         OA2 = "V"
         OA3 = "O2S2 Sensor ----------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_O2S2_WRa_lambda(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         AF_pid = "35"
         valx = Me.get_O2_WR_lambda("01", "35")
         OA0 = valx
         OA1 = Format(valx.ToString(" 0.000"), "")
         OA2 = " Lambda"
         OA3 = "O2S2 Sensor ----------- "
-        PID_str = OA1
-        get_O2S2_WRa_lambda = PID_str
+        get_O2S2_WRa_lambda = OA1
     End Function
 
     Public Function get_O2S3_WRa_I(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         valx = Me.get_O2_WRa_I("01", "36")
         OA0 = valx
         OA1 = Str$(Int(valx))
         OA2 = "I"
         OA3 = "O2S3 Sensor ----------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_O2S3_WRa_lambda(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         AF_pid = "36"
         valx = Me.get_O2_WR_lambda("01", "36")
         OA0 = valx
         OA1 = Format(valx.ToString(" 0.000"), "")
         OA2 = " Lambda"
         OA3 = "O2S3 Sensor ----------- "
-        PID_str = OA1
-        get_O2S3_WRa_lambda = PID_str
+        get_O2S3_WRa_lambda = OA1
     End Function
 
     Public Function get_O2S4_WRa_I(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         valx = Me.get_O2_WRa_I("01", "37")
         OA0 = valx
         OA1 = Str$(Int(valx))
         OA2 = "I"
         OA3 = "O2S4 Sensor ----------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_O2S4_WRa_lambda(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         AF_pid = "37"
         valx = Me.get_O2_WR_lambda("01", "37")
         OA0 = valx
         OA1 = Format(valx.ToString(" 0.000"), "")
         OA2 = " Lambda"
         OA3 = "O2S4 Sensor ----------- "
-        PID_str = OA1
-        get_O2S4_WRa_lambda = PID_str
+        get_O2S4_WRa_lambda = OA1
     End Function
 
     Public Function get_O2S5_WRa_I(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         valx = Me.get_O2_WRa_I("01", "38")
         OA0 = valx
         OA1 = Str$(Int(valx))
         OA2 = "I"
         OA3 = "O2S5 Sensor ----------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_O2S5_WRa_lambda(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         AF_pid = "38"
         valx = Me.get_O2_WR_lambda("01", "38")
         OA0 = valx
         OA1 = Format(valx.ToString(" 0.000"), "")
         OA2 = " Lambda"
         OA3 = "O2S5 Sensor ----------- "
-        PID_str = OA1
-        get_O2S5_WRa_lambda = PID_str
+        get_O2S5_WRa_lambda = OA1
     End Function
 
     Public Function get_O2S6_WRa_I(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         valx = Me.get_O2_WRa_I("01", "39")
         OA0 = valx
         OA1 = Str$(Int(valx))
         OA2 = "I"
         OA3 = "O2S6 Sensor ----------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_O2S6_WRa_lambda(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         AF_pid = "39"
         valx = Me.get_O2_WR_lambda("01", "39")
         OA0 = valx
         OA1 = Format(valx.ToString(" 0.000"), "")
         OA2 = " Lambda"
         OA3 = "O2S6 Sensor ----------- "
-        PID_str = OA1
-        get_O2S6_WRa_lambda = PID_str
+        get_O2S6_WRa_lambda = OA1
     End Function
 
     Public Function get_O2S7_WRa_I(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         valx = Me.get_O2_WRa_I("01", "3A")
         OA0 = valx
         OA1 = Str$(Int(valx))
         OA2 = "I"
         OA3 = "O2S7 Sensor ----------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_O2S7_WRa_lambda(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         AF_pid = "3A"
         valx = Me.get_O2_WR_lambda("01", "3A")
         OA0 = valx
         OA1 = Format(valx.ToString(" 0.000"), "")
         OA2 = " Lambda"
         OA3 = "O2S7 Sensor ----------- "
-        PID_str = OA1
-        get_O2S7_WRa_lambda = PID_str
+        get_O2S7_WRa_lambda = OA1
     End Function
 
     Public Function get_O2S8_WRa_I(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         valx = Me.get_O2_WRa_I("01", "3B")
         OA0 = valx
         OA1 = Str$(Int(valx))
         OA2 = "I"
         OA3 = "O2S8 Sensor ----------- "
-        PID_str = OA1
-        Return PID_str
+        Return OA1
     End Function
 
     Function get_O2S8_WRa_lambda(ByRef mode As Integer) As String
         Dim valx As Double
-        Dim PID_str As String
         AF_pid = "3B"
         valx = Me.get_O2_WR_lambda("01", "3B")
         OA0 = valx
         OA1 = Format(valx.ToString(" 0.000"), "")
         OA2 = " Lambda"
         OA3 = "O2S8 Sensor ----------- "
-        PID_str = OA1
-        get_O2S8_WRa_lambda = PID_str
+        get_O2S8_WRa_lambda = OA1
     End Function
 
     Function get_CAT_Temp11(ByRef mode As Integer) As String
         Dim temp, temp1 As String
         Dim valx, valx1 As Double
         Dim ECU_response As String
-        Dim PID_str As String
         temp = "0" + Mid(Str(7 + intMode2_offset), 2, 1)
         ECU_response = Me.get_ecu_PID(strMode, "3C", temp)
         temp = Mid$(ECU_response, 12 + (intMode2_offset * 2), 2)
@@ -355,15 +312,13 @@ Partial Public Class frmOBDScanMain
             OA2 = "Deg F"
         End If
         OA3 = "CAT11 Temp ------------ "
-        PID_str = OA1
-        get_CAT_Temp11 = PID_str
+        get_CAT_Temp11 = OA1
     End Function
 
     Function GET_CAT_Temp21(ByRef mode As Integer) As String
         Dim temp, temp1 As String
         Dim valx, valx1 As Double
         Dim ECU_response As String
-        Dim PID_str As String
         temp = "0" + Mid(Str(7 + intMode2_offset), 2, 1)
         ECU_response = Me.get_ecu_PID(strMode, "3D", temp)
         temp = Mid$(ECU_response, 12 + (intMode2_offset * 2), 2)
@@ -381,15 +336,13 @@ Partial Public Class frmOBDScanMain
             OA2 = "Deg F"
         End If
         OA3 = "CAT21 Temp ------------ "
-        PID_str = OA1
-        GET_CAT_Temp21 = PID_str
+        GET_CAT_Temp21 = OA1
     End Function
 
     Function GET_CAT_Temp12(ByRef mode As Integer) As String
         Dim temp, temp1 As String
         Dim valx, valx1 As Double
         Dim ECU_response As String
-        Dim PID_str As String
         temp = "0" + Mid(Str(7 + intMode2_offset), 2, 1)
         ECU_response = Me.get_ecu_PID(strMode, "3E", temp)
         temp = Mid$(ECU_response, 12 + (intMode2_offset * 2), 2)
@@ -407,15 +360,13 @@ Partial Public Class frmOBDScanMain
             OA2 = "Deg F"
         End If
         OA3 = "CAT12 Temp ------------ "
-        PID_str = OA1
-        GET_CAT_Temp12 = PID_str
+        GET_CAT_Temp12 = OA1
     End Function
 
     Function GET_CAT_Temp22(ByRef mode As Integer) As String
         Dim temp, temp1 As String
         Dim valx, valx1 As Double
         Dim ECU_response As String
-        Dim PID_str As String
         temp = "0" + Mid(Str(7 + intMode2_offset), 2, 1)
         ECU_response = Me.get_ecu_PID(strMode, "3F", temp)
         temp = Mid$(ECU_response, 12 + (intMode2_offset * 2), 2)
@@ -433,8 +384,7 @@ Partial Public Class frmOBDScanMain
             OA2 = "Deg F"
         End If
         OA3 = "CAT22 Temp ------------ "
-        PID_str = OA1
-        GET_CAT_Temp22 = PID_str
+        GET_CAT_Temp22 = OA1
     End Function
 
     Private Function Get_Mode22(ByVal PID_hi As Byte, ByVal PID_lo As Byte) As Array

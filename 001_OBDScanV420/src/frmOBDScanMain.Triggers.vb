@@ -113,8 +113,7 @@ L0:
         wait_sync(sync_string)
         instring = instring + OBDinput(sync_string)
 
-        Dim TSTR As String = "800204"
-        OBDoutput(TSTR)
+        OBDoutput("800204")
         outstr = ""
         ' Loops until more than 2 bytes are buffered or bQuit is set, and Mode1_scan runs either
         ' way.
