@@ -143,9 +143,9 @@ Module FTDI_USB
 
     ''' <summary>
     ''' Sends the string as is, one byte per character. Nothing is appended, so any terminator the
-    ''' tool needs must already be in str_Renamed.
+    ''' tool needs must already be in strOUT.
     ''' </summary>
-    Public Sub STD_CMD_OUT(ByRef str_Renamed As String)
+    Public Sub STD_CMD_OUT(ByRef strOUT As String)
         'send a standard OBD command such as 01 05
         Dim m(7) As Object
         Dim byte_out As Byte
@@ -154,15 +154,15 @@ Module FTDI_USB
         Dim ii As Short
 
         lngBytesWritten = 0 'initialize bytes written
-        lpszBuff = str_Renamed 'set buffer
+        lpszBuff = strOUT 'set buffer
         Dim temp As String
-        For ii = 1 To Len(str_Renamed)
-            temp = Mid(str_Renamed, ii, 1)
+        For ii = 1 To Len(strOUT)
+            temp = Mid(strOUT, ii, 1)
             byte_out = CByte(Asc(temp))
             temp = Hex(byte_out)
         Next ii
         'send the data
-        If FT_Write(lngHandle, lpszBuff, Len(str_Renamed), lngBytesWritten) <> FT_OK Then 'if fail
+        If FT_Write(lngHandle, lpszBuff, Len(strOUT), lngBytesWritten) <> FT_OK Then 'if fail
             MsgBox("USB Write Failed, Restart Program")
             If FT_Close(lngHandle) <> FT_OK Then
                 MsgBox("Close Failed")

@@ -12,7 +12,7 @@ Partial Public Class frmOBDScanMain
 
     Private Sub Mode3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mode3.Click
         'Mode 3
-        Dim n, value_a, value_b, ngar, endar As Integer
+        Dim n, value_a, value_b, value_c, value_d As Integer
         Dim lp As Boolean
         Dim ls1, ls2, ls3, ls4 As String
         Dim ls_tc As String = ""
@@ -79,8 +79,8 @@ Partial Public Class frmOBDScanMain
 
                 value_a = conv_hex(Mid(ls3, 12, 2))
                 value_b = conv_hex(Mid(ls3, 14, 2))
-                ngar = conv_hex(Mid(ls3, 16, 2))
-                endar = conv_hex(Mid(ls3, 18, 2))
+                value_c = conv_hex(Mid(ls3, 16, 2))
+                value_d = conv_hex(Mid(ls3, 18, 2))
 
 
                 ' Bit 7 of this byte is the MIL flag and the lower seven bits are the stored code

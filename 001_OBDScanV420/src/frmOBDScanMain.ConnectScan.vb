@@ -938,7 +938,7 @@ L1:
 
     Public Sub get_MIL(ByRef mode As Integer)
 
-        Dim A4, A3, mapms, mafms As Integer
+        Dim A4, A3, supported, incomplete As Integer
         Dim scans, p_temp As String
 
         scans = get_ecu_PID("01", "01", "09")
@@ -948,10 +948,10 @@ L1:
         A3 = conv_hex(p_temp)
         p_temp = Mid(scans, 16, 2)
 
-        mapms = conv_hex(p_temp)
+        supported = conv_hex(p_temp)
 
         p_temp = Mid(scans, 18, 2)
-        mafms = conv_hex(p_temp)
+        incomplete = conv_hex(p_temp)
 
 
         textECU.Text = ""
@@ -970,8 +970,8 @@ L1:
         textECU.Text = textECU.Text + vbCrLf
 
         ' In A3, bits 0-2 say a monitor is supported and bits 4-6 say the same monitor is
-        ' incomplete. In mapms and mafms, the same bit position pairs "supported" with
-        ' "incomplete".
+        ' incomplete. The bytes supported and incomplete pair the two flags at the same bit
+        ' position instead.
         If ((A3 And 1) = 1) Then
 
 
@@ -1008,8 +1008,8 @@ L1:
 
 
         End If
-        If ((mapms And 1) = 1) Then
-            If (mafms And 1) = 1 Then
+        If ((supported And 1) = 1) Then
+            If (incomplete And 1) = 1 Then
                 textECU.Text = textECU.Text + "Catalyst Monitoring           Incomplete" + vbCrLf
 
             Else
@@ -1019,8 +1019,8 @@ L1:
 
 
         End If
-        If ((mapms And 2) = 2) Then
-            If (mafms And 2) = 2 Then
+        If ((supported And 2) = 2) Then
+            If (incomplete And 2) = 2 Then
                 textECU.Text = textECU.Text + "Heated Catalyst Monitoring    Incomplete" + vbCrLf
 
             Else
@@ -1030,8 +1030,8 @@ L1:
             End If
 
         End If
-        If ((mapms And 4) = 4) Then
-            If (mafms And 4) = 4 Then
+        If ((supported And 4) = 4) Then
+            If (incomplete And 4) = 4 Then
                 textECU.Text = textECU.Text + "Evaporative System Monitoring Incomplete" + vbCrLf
 
             Else
@@ -1040,8 +1040,8 @@ L1:
             End If
 
         End If
-        If ((mapms And 8) = 8) Then
-            If (mafms And 8) = 8 Then
+        If ((supported And 8) = 8) Then
+            If (incomplete And 8) = 8 Then
                 textECU.Text = textECU.Text + "Sec. Air System Monitoring    Incomplete" + vbCrLf
 
             Else
@@ -1049,8 +1049,8 @@ L1:
             End If
 
         End If
-        If ((mapms And 16) = 16) Then
-            If (mafms And 16) = 16 Then
+        If ((supported And 16) = 16) Then
+            If (incomplete And 16) = 16 Then
                 textECU.Text = textECU.Text + "A/C Refrigerant Monitoring    Incomplete" + vbCrLf
 
             Else
@@ -1059,8 +1059,8 @@ L1:
             End If
 
         End If
-        If ((mapms And 32) = 32) Then
-            If (mafms And 32) = 32 Then
+        If ((supported And 32) = 32) Then
+            If (incomplete And 32) = 32 Then
                 textECU.Text = textECU.Text + "O2 Sensor Monitoring          Incomplete" + vbCrLf
 
             Else
@@ -1069,8 +1069,8 @@ L1:
             End If
 
         End If
-        If ((mapms And 64) = 64) Then
-            If (mafms And 64) = 64 Then
+        If ((supported And 64) = 64) Then
+            If (incomplete And 64) = 64 Then
                 textECU.Text = textECU.Text + "O2 Sensor Heater Monitoring   Incomplete" + vbCrLf
 
             Else
@@ -1078,8 +1078,8 @@ L1:
             End If
 
         End If
-        If ((mapms And 128) = 128) Then
-            If (mafms And 128) = 128 Then
+        If ((supported And 128) = 128) Then
+            If (incomplete And 128) = 128 Then
                 textECU.Text = textECU.Text + "EGR Monitoring                Incomplete" + vbCrLf
 
             Else

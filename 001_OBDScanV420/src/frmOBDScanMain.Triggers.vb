@@ -15,8 +15,7 @@ Partial Public Class frmOBDScanMain
         lblTRIG.Text = "Enter Minutes (1-60)"
 L0:
         On Error GoTo -1 ' the handled error ends here, so a further wrong entry comes back to L0 too
-        Dim mmm As String
-        Dim vvv As Single
+        Dim value As Single
         Do
             txtTRIG.Focus()
             bTRIG = False
@@ -25,13 +24,12 @@ L0:
             Do Until bTRIG
                 System.Windows.Forms.Application.DoEvents()
             Loop
-            mmm = txtTRIG.Text
-            vvv = CSng(mmm)
+            value = CSng(txtTRIG.Text)
             ' Negative or over-limit entries reset the box to "00" and wait for another click.
-            If vvv < 0 Then
+            If value < 0 Then
                 MsgBox(" Value must be 1-60")
                 txtTRIG.Text = "00"
-            ElseIf vvv > 60 Then
+            ElseIf value > 60 Then
                 MsgBox(" Value must be 1-60")
                 txtTRIG.Text = "00"
             Else
@@ -39,7 +37,7 @@ L0:
             End If
         Loop
         ' CInt rounds half to even, so 2.5 gives 2 and 3.5 gives 4.
-        get_time_val = CInt(vvv)
+        get_time_val = CInt(value)
     End Function
 
     Function get_speed_val() As Integer
@@ -50,27 +48,25 @@ L0:
         lblTRIG.Text = "Enter Speed (1-120)"
 L0:
         On Error GoTo -1
-        Dim mmm As String
-        Dim vvv As Single
+        Dim value As Single
         Do
             txtTRIG.Focus()
             bTRIG = False
             Do Until bTRIG
                 System.Windows.Forms.Application.DoEvents()
             Loop
-            mmm = txtTRIG.Text
-            vvv = CSng(mmm)
-            If vvv < 0 Then
+            value = CSng(txtTRIG.Text)
+            If value < 0 Then
                 MsgBox(" Value must be 1-120")
                 txtTRIG.Text = "00"
-            ElseIf vvv > 120 Then
+            ElseIf value > 120 Then
                 MsgBox(" Value must be 1-120")
                 txtTRIG.Text = "00"
             Else
                 Exit Do
             End If
         Loop
-        get_speed_val = CInt(vvv)
+        get_speed_val = CInt(value)
     End Function
 
     Function get_rpm_val() As Integer
@@ -81,27 +77,25 @@ L0:
         lblTRIG.Text = "Enter RPM (1-12,000)"
 L0:
         On Error GoTo -1
-        Dim mmm As String
-        Dim vvv As Single
+        Dim value As Single
         Do
             txtTRIG.Focus()
             bTRIG = False
             Do Until bTRIG
                 System.Windows.Forms.Application.DoEvents()
             Loop
-            mmm = txtTRIG.Text
-            vvv = CSng(mmm)
-            If vvv < 0 Then
+            value = CSng(txtTRIG.Text)
+            If value < 0 Then
                 MsgBox(" Value must be 1-12000")
                 txtTRIG.Text = "00"
-            ElseIf vvv > 12000 Then
+            ElseIf value > 12000 Then
                 MsgBox(" Value must be 1-12000")
                 txtTRIG.Text = "00"
             Else
                 Exit Do
             End If
         Loop
-        get_rpm_val = CInt(vvv)
+        get_rpm_val = CInt(value)
     End Function
     Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
         Dim outstr As String
