@@ -263,7 +263,7 @@ Partial Public Class frmOBDScanMain
 
     End Function
 
-    ' $D$: accelerator pedal D
+    ' PID 49: accelerator pedal position D
     Function get_accelerator_pedal_positionD(ByRef mode As Integer) As String
         Dim bcnt As String
         Dim a As Single
@@ -285,7 +285,7 @@ Partial Public Class frmOBDScanMain
 
     End Function
 
-    ' $E$: pedal position E
+    ' PID 4A: accelerator pedal position E
     Function get_accelerator_pedal_positionE(ByRef mode As Integer) As String
         Dim bcnt As String
         Dim a As Single
@@ -306,7 +306,7 @@ Partial Public Class frmOBDScanMain
 
     End Function
 
-    ' $F$: pedal position F
+    ' PID 4B: accelerator pedal position F
     Function get_accelerator_pedal_positionF(ByRef mode As Integer) As String
         Dim bcnt As String
         Dim a As Single
@@ -328,7 +328,7 @@ Partial Public Class frmOBDScanMain
 
     End Function
 
-    ' $C$: control
+    ' PID 4C: commanded throttle actuator control
     Function get_commanded_throttle_actuator_control(ByRef mode As Integer) As String
         Dim bcnt As String
         Dim a As Single
@@ -350,7 +350,7 @@ Partial Public Class frmOBDScanMain
 
     End Function
 
-    ' $M$: minutes with MIL
+    ' PID 4D: minutes run with the MIL on
     Function get_minutes_with_mil(ByRef mode As Integer) As String
         Dim bcnt As String
         Dim a, b As Single
@@ -376,7 +376,7 @@ Partial Public Class frmOBDScanMain
 
     End Function
 
-    ' $T$: time since clear
+    ' PID 4E: time since trouble codes cleared
     Function get_time_since_TC_clear(ByRef mode As Integer) As String
         Dim bcnt As String
         Dim a, b As Single
