@@ -1,8 +1,5 @@
-Imports Solvonex.Instrumentation.WF.Std
 Imports Microsoft.Win32
 Imports Microsoft.VisualBasic
-Imports Solvonex.Instrumentation.WF.Common
-Imports Solvonex.Instrumentation.WF.Plot
 Imports System.Threading
 Partial Public Class frmOBDScanMain
     Inherits System.Windows.Forms.Form

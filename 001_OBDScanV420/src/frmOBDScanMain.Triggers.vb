@@ -1,7 +1,6 @@
 Imports Microsoft.VisualBasic.DateAndTime
 Imports System.IO.Ports
 Imports System.Timers
-Imports Solvonex.Instrumentation.WF.Plot
 
 Partial Public Class frmOBDScanMain
     Inherits System.Windows.Forms.Form
