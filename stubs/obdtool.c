@@ -4,7 +4,7 @@
  *
  * It creates a pseudo-terminal, links the slave side under a COM port name (default "COM3" in the
  * current directory; Mono opens a COM name as a path relative to the working directory) and answers
- * the program's protocol on it (../shared/notes/obd-program.md, section 4):
+ * the program's protocol on it:
  *  - idle: an "S" every 25 ms, stopped from the first byte of a command until its reply is written;
  *  - commands of 6 hex characters MMPPCC (also sent in 2-character pieces), answered 30 ms after
  *    their last byte, in one write: "V" + 48 6B <ECU> + mode+0x40 + PID + data as uppercase hex,
